@@ -1,0 +1,14 @@
+<Global.System.Runtime.InteropServices.ComVisible(False)> _
+Public Class KeyUpEventArgs
+  Inherits KeyEventArgs
+
+  Public Sub New()
+    MyBase.New()
+  End Sub
+
+  Public Overrides Function PreProcess() As Boolean
+    ' Publishes this object on the sender. The sender must be a Control, or DirectCast throws.
+    DirectCast(Me.Sender, Control).KeyUpEventArgs = Me
+  End Function
+
+End Class
