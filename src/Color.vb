@@ -16,7 +16,7 @@ Public Class Color
 	''' Owned by this wrapper and set only through Attach. Its default is
 	''' System.Drawing.Color.Empty.
 	''' </summary>
-	Private m_Color As System.Drawing.Color
+	Private m_Color As Global.System.Drawing.Color
 	''' <summary>
 	''' COM activation needs this public parameterless constructor. It leaves m_Color at its
 	''' default, so IsEmpty is True and A, R, G, B and ToArgb are 0 until a real color is supplied.
@@ -31,7 +31,7 @@ Public Class Color
 	''' KnownColor overload serve managed callers and the factory members, which hand each result
 	''' back as a new wrapper.
 	''' </summary>
-	Public Sub New(color As System.Drawing.Color)
+	Public Sub New(color As Global.System.Drawing.Color)
 		Attach(color)
 	End Sub
 	
@@ -41,7 +41,7 @@ Public Class Color
 	''' they are read.
 	''' </summary>
 	Public Sub New(color As KnownColor)
-		Attach(System.Drawing.Color.FromKnownColor(color))
+		Attach(Global.System.Drawing.Color.FromKnownColor(color))
 	End Sub
 
 	''' <summary>
@@ -54,7 +54,7 @@ Public Class Color
 		' of failing. A non-null value that is not a System.Drawing.Color throws
 		' InvalidCastException at CType. Every constructor comes through here, and this is the
 		' only assignment to m_Color.
-		m_Color = CType(If(color, Activator.CreateInstance(GetType(System.Drawing.Color))), System.Drawing.Color)
+		m_Color = CType(If(color, Activator.CreateInstance(GetType(Global.System.Drawing.Color))), Global.System.Drawing.Color)
 	End Function
 
 	''' <summary>
@@ -62,7 +62,7 @@ Public Class Color
 	''' caller gets a copy and m_Color keeps its value.
 	''' </summary>
 	<ComVisible(false)> _
-	Public Function Detach() As System.Drawing.Color
+	Public Function Detach() As Global.System.Drawing.Color
 		Detach = m_Color
 	End Function
 
@@ -128,7 +128,7 @@ Public Class Color
 	''' </summary>
 	<Description("Creates a Color structure from the four 8-bit ARGB component (alpha, red, green, and blue) values.")> _
 	Public Function FromArgb(alpha As Integer, red As Integer, green As Integer, blue As Integer) As Color
-		return new Color(System.Drawing.Color.FromArgb(alpha, red, green, blue))
+		return new Color(Global.System.Drawing.Color.FromArgb(alpha, red, green, blue))
 	End Function
 
 	''' <summary>
@@ -138,7 +138,7 @@ Public Class Color
 	''' </summary>
 	<Description("Creates a Color structure from the specified 8-bit color values (red, green, and blue). The alpha value is implicitly 255 (fully opaque).")> _
 	Public Function FromRgb(red As Integer, green As Integer, blue As Integer) As Color
-		Return new Color(System.Drawing.Color.FromArgb(red, green, blue))
+		Return new Color(Global.System.Drawing.Color.FromArgb(red, green, blue))
 	End Function
 
 	''' <summary>
@@ -148,7 +148,7 @@ Public Class Color
 	''' </summary>
 	<Description("Creates a Color structure from the specified name of a pre-defined color.")> _
 	Public Function FromName(name As String) As Color
-		Return new Color(System.Drawing.Color.FromName(name))
+		Return new Color(Global.System.Drawing.Color.FromName(name))
 	End Function
 
 	' System-defined colors

@@ -1175,7 +1175,7 @@ Public Class Control
             ea.Y = e.Y
             ea.Sender = Me
             ea.EventString = m_MouseDown
-            Kixforms.MessageQueue.Add(ea)
+            MessageQueue.Add(ea)
         End If
     End Sub
 
@@ -1230,7 +1230,7 @@ Public Class Control
             ea.X = e.X
             ea.Y = e.Y
             ea.EventString = m_MouseMove
-            Kixforms.MessageQueue.Add(ea)
+            MessageQueue.Add(ea)
         End If
     End Sub
 
@@ -1248,7 +1248,7 @@ Public Class Control
             ea.Y = e.Y
             ea.EventString = m_MouseUp
             ea.Control = Me
-            Kixforms.MessageQueue.Add(ea)
+            MessageQueue.Add(ea)
         End If
     End Sub
 
@@ -1277,7 +1277,7 @@ Public Class Control
             ' clip rectangle is copied into a new wrapper for the same reason.
             ea.Graphics = New Kixforms.Graphics(Me.m_Control.CreateGraphics)
             ea.ClipRectangle = New Rectangle(e.ClipRectangle)
-            Kixforms.MessageQueue.Add(ea)
+            MessageQueue.Add(ea)
         End If
     End Sub
 

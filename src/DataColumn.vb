@@ -18,7 +18,7 @@ Public Class DataColumn
         ' This lookup is case-insensitive and throws for an unknown name, so "system.int32"
         ' gives Int32. A name without an assembly resolves only from this assembly or
         ' mscorlib; other types need an assembly-qualified name.
-        If DataType Is Nothing = False Then l_DataColumn.DataType = Type.GetType(DataType, True, True)
+        If DataType Is Nothing = False Then l_DataColumn.DataType = Global.System.Type.GetType(DataType, True, True)
 
         Attach(l_DataColumn)
 
@@ -106,7 +106,7 @@ Public Class DataColumn
             ' Unlike the constructor, this lookup is case-sensitive and returns Nothing for an
             ' unknown name instead of throwing. ADO.NET refuses a type change once the column
             ' holds data.
-            m_DataColumn.DataType = Type.GetType(value)
+            m_DataColumn.DataType = Global.System.Type.GetType(value)
 
         End Set
     End Property

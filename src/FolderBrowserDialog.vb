@@ -22,7 +22,7 @@ Public Class FolderBrowserDialog
     ''' before any explicit Attach.
     ''' </summary>
     Sub New()
-        Attach(New Global.System.Windows.Forms.FolderBrowserDialog)
+        Attach(CObj(New Global.System.Windows.Forms.FolderBrowserDialog))
     End Sub
 
     ''' <summary>

@@ -14,7 +14,7 @@ Public Class FontDialog
     Private m_FontDialog As Global.System.Windows.Forms.FontDialog
 
     Sub New()
-        Attach(New Global.System.Windows.Forms.FontDialog)
+        Attach(CObj(New Global.System.Windows.Forms.FontDialog))
     End Sub
 
     <ComVisible(False)> _

@@ -4,6 +4,7 @@ Imports System.Runtime.InteropServices
 ''' Helpers shared by the wrapper classes: Win32 declarations, the IConnect contract and conversions
 ''' from framework objects to their COM wrappers.
 ''' </summary>
+Namespace Global
 Friend Module [Global]
 
 
@@ -45,13 +46,13 @@ Friend Module [Global]
         If Not obj Is Nothing Then
 
             If TypeOf obj Is Global.System.Data.DataView Then
-                Return New DataView(CType(obj, Global.System.Data.DataView))
+                Return New Kixforms.DataView(CType(obj, Global.System.Data.DataView))
             ElseIf TypeOf obj Is Global.System.Data.DataTable Then
-                Return New DataTable(CType(obj, Global.System.Data.DataTable))
+                Return New Kixforms.DataTable(CType(obj, Global.System.Data.DataTable))
             ElseIf TypeOf obj Is Global.System.Data.DataSet Then
-                Return New DataSet(CType(obj, Global.System.Data.DataSet))
+                Return New Kixforms.DataSet(CType(obj, Global.System.Data.DataSet))
             ElseIf TypeOf obj Is Global.System.Collections.ArrayList Then
-                Return New ArrayList(CType(obj, Global.System.Collections.ArrayList))
+                Return New Kixforms.ArrayList(CType(obj, Global.System.Collections.ArrayList))
             End If
 
         End If
@@ -61,15 +62,15 @@ Friend Module [Global]
     End Function
 
     <ComVisible(False)> _
-    Public Function ParseImage(ByVal image As Global.System.Drawing.Image) As Image
+    Public Function ParseImage(ByVal image As Global.System.Drawing.Image) As Kixforms.Image
 
         ' Bitmap is tested before the general case so bitmaps get the Bitmap wrapper; Nothing in
         ' gives Nothing out.
         If Not image Is Nothing Then
             If TypeOf image Is Global.System.Drawing.Bitmap Then
-                Return New Bitmap(CType(image, Global.System.Drawing.Bitmap))
+                Return New Kixforms.Bitmap(CType(image, Global.System.Drawing.Bitmap))
             Else
-                Return New Image(image)
+                Return New Kixforms.Image(image)
             End If
         End If
 
@@ -78,3 +79,4 @@ Friend Module [Global]
     End Function
 
 End Module
+End Namespace

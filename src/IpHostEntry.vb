@@ -29,7 +29,7 @@ Public Class IpHostEntry
         Get
 
             Dim tmpIntg As Integer
-            Dim tmpArrList As New ArrayList
+            Dim tmpArrList As New Global.System.Collections.ArrayList
             Dim ipAddy As IpAddress
 
             ' Each address gets its own IpAddress wrapper so scripts see this library's members.

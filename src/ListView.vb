@@ -332,9 +332,9 @@ Imports WindowsForms = System.Windows.Forms
             ItemCheckEventArgs = New ItemCheckEventArgs
             ' These values are copied before NewValue is reset below, so the queued args still
             ' carry the state the user asked for.
-            ItemCheckEventArgs.CurrentValue = e.CurrentValue
+            ItemCheckEventArgs.CurrentValue = CType(e.CurrentValue, CheckState)
             ItemCheckEventArgs.Index = e.Index
-            ItemCheckEventArgs.NewValue = e.NewValue
+            ItemCheckEventArgs.NewValue = CType(e.NewValue, CheckState)
             ItemCheckEventArgs.Sender = Me
             ItemCheckEventArgs.EventString = m_ItemCheck
             Call MessageQueue.Add(ItemCheckEventArgs)

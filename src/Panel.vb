@@ -45,10 +45,10 @@ Public Class Panel
 	<Description("Indicates the border style for the control.")> _
 	Property BorderStyle() As BorderStyle
 		Get
-			Return m_Panel.BorderStyle
+			Return CType(m_Panel.BorderStyle, BorderStyle)
 		End Get
 		Set(ByVal NewValue As BorderStyle)
-			m_Panel.BorderStyle = NewValue
+			m_Panel.BorderStyle = CType(NewValue, Global.System.Windows.Forms.BorderStyle)
 		End Set
 	End Property
 

@@ -46,10 +46,10 @@ Public Class PictureBox
 	<Description("Indicates the border style for the control.")> _
 	Overloads Property BorderStyle() As BorderStyle
 		Get
-			Return m_PictureBox.BorderStyle
+			Return CType(m_PictureBox.BorderStyle, BorderStyle)
 		End Get
 		Set(ByVal NewValue As BorderStyle)
-			m_PictureBox.BorderStyle = NewValue
+			m_PictureBox.BorderStyle = CType(NewValue, Global.System.Windows.Forms.BorderStyle)
 			OnExit(Nothing)
 		End Set
 	End Property

@@ -95,7 +95,7 @@ Public Class ProgressBarEx
 	''' </summary>
 	Sub New()
 		m_ProgressBar = New RTProgressBar
-		m_ProgressBar.Dock = DockStyle.Fill
+		m_ProgressBar.Dock = Global.System.Windows.Forms.DockStyle.Fill
 		MyBase.Width = m_ProgressBar.Width
 		MyBase.Height = m_ProgressBar.Height
 		Controls.Add(m_ProgressBar)

@@ -58,8 +58,8 @@ Public Class Bitmap
         Dim Base64String As Byte()
         Base64String = Convert.FromBase64String(s)
         ' The stream is left open because GDI+ reads from it for as long as the bitmap lives.
-        Dim ImageStream As New MemoryStream(Base64String)
-        BitmapData = New Global.System.Drawing.Bitmap(CType(ImageStream,Stream))
+        Dim ImageStream As New Global.System.IO.MemoryStream(Base64String)
+        BitmapData = New Global.System.Drawing.Bitmap(CType(ImageStream,Global.System.IO.Stream))
 		Return new Bitmap(BitmapData)
 	End Function
 
@@ -77,9 +77,9 @@ Public Class Bitmap
 
     <Description("Converts the Bitmap to a string consisting of base 64 digits.")> _
     Function ToBase64String(Optional ByVal format As ImageFormat = Nothing) As String
-        Dim ImageStream As MemoryStream
+        Dim ImageStream As Global.System.IO.MemoryStream
         Dim ImageData As String
-        ImageStream = New MemoryStream()
+        ImageStream = New Global.System.IO.MemoryStream()
 
         If not format Is Nothing Then
             m_Bitmap.Save(ImageStream, format.Detach())

@@ -5,6 +5,8 @@ Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms
 
+<Assembly: Global.System.Reflection.AssemblyTitle("Kixforms")>
+
 ''' <summary>
 ''' Application state lives in a shared flag, so every wrapper instance reports the same IsRunning
 ''' value for the whole process.
@@ -215,4 +217,49 @@ Public Class [ArrayList]
         m_Enumerator.Reset()
     End Sub    	
 	
+End Class
+
+''' <summary>
+''' The start object a script creates first. Its shared members hold the event queue that the
+''' wrappers fill and DoEvents empties, and the helpers every wrapper calls.
+''' </summary>
+<ClassInterface(ClassInterfaceType.AutoDual)> _
+<Guid("0E7D3C51-6A3B-4F0C-9B52-3C1D2E8F4A71")> _
+<ProgId("Kixforms.System")> _
+<Description("Creates the objects of the library and processes their events.")> _
+Public Class System
+
+	<ComVisible(False)> Public Shared ReadOnly MessageQueue As New Global.System.Collections.Generic.List(Of EventArgs)
+	<ComVisible(False)> Public Shared ReadOnly Random As New Global.System.Random()
+	Private Shared m_LastEvent As EventArgs = Nothing
+
+	''' <summary>
+	''' Runs after each call a script makes and hands its argument back.
+	''' </summary>
+	<ComVisible(False)> _
+	Public Shared Function OnExit(Optional ByVal value As Object = Nothing) As Object
+		Return value
+	End Function
+
+	''' <summary>
+	''' Finishes the event handed out last time, then returns the code of the oldest queued event,
+	''' processing Windows messages until one comes when wait is True.
+	''' </summary>
+	<ComVisible(False)> _
+	Public Shared Function SharedDoEvents(ByVal wait As Boolean) As String
+		If m_LastEvent IsNot Nothing Then m_LastEvent.PostProcess()
+		m_LastEvent = Nothing
+		Do
+			Global.System.Windows.Forms.Application.DoEvents()
+			If MessageQueue.Count > 0 Then
+				m_LastEvent = MessageQueue(0)
+				MessageQueue.RemoveAt(0)
+				m_LastEvent.PreProcess()
+				Return m_LastEvent.EventString
+			End If
+			If Not wait Then Return ""
+			Global.System.Threading.Thread.Sleep(10)
+		Loop
+	End Function
+
 End Class

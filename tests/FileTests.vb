@@ -1,0 +1,18 @@
+Imports Xunit
+
+Public Class FileTests
+
+    <Fact>
+    Public Sub OpenTextReadsLineByLine()
+        Dim path As String = Global.System.IO.Path.GetTempFileName()
+        Global.System.IO.File.WriteAllText(path, "first" & vbLf & "second" & vbLf)
+        Dim reader As Kixforms.StreamReader = New Kixforms.File().OpenText(path)
+        Assert.Equal("first", reader.ReadLine())
+        Assert.False(reader.EndOfStream)
+        Assert.Equal("second", reader.ReadLine())
+        Assert.True(reader.EndOfStream)
+        reader.Close()
+        Global.System.IO.File.Delete(path)
+    End Sub
+
+End Class
