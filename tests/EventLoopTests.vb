@@ -13,18 +13,38 @@ Public Class EventLoopTests
         Loop
     End Sub
 
+    Friend Shared Sub Click(ByVal button As Kixforms.Button)
+        CType(button.Detach(), Global.System.Windows.Forms.Button).PerformClick()
+    End Sub
+
     <Fact>
-    Public Sub ButtonClickCodeComesBackOnce()
+    Public Sub ClickCodesComeBackOldestFirstThenNothing()
         Drain()
         Dim form As New Kixforms.Form()
-        Dim button As New Kixforms.Button()
-        button.Click = "OnOK()"
-        form.Controls.Add(button)
+        Dim ok As New Kixforms.Button()
+        Dim cancel As New Kixforms.Button()
+        ok.Click = "OnOK()"
+        cancel.Click = "OnCancel()"
+        form.Controls.Add(ok)
+        form.Controls.Add(cancel)
         form.Show()
-        CType(button.Detach(), Global.System.Windows.Forms.Button).PerformClick()
+        Click(cancel)
+        Click(ok)
+        Assert.Equal("OnCancel()", form.DoEvents())
         Assert.Equal("OnOK()", form.DoEvents())
         Assert.Equal("", form.DoEvents(False))
         form.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub ControlsGiveBackTheirWrappers()
+        Dim form As New Kixforms.Form()
+        Dim button As New Kixforms.Button()
+        Dim box As New Kixforms.TextBox()
+        form.Controls.Add(button)
+        form.Controls.Add(box)
+        Assert.Same(button, form.Controls.Item(0))
+        Assert.Same(box, form.Controls.Item(1))
     End Sub
 
     <Fact>
