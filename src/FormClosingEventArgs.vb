@@ -22,4 +22,17 @@ Partial Public Class FormClosingEventArgs : Inherits CancelEventArgs
     CType(Sender, Form).ClosingEventArgs = Me
   End Function
 
+  ''' <summary>
+  ''' Runs after the script's Closing code. Unless the script set Cancel, the close that OnClosing
+  ''' held back goes through, without queuing the Closing code again.
+  ''' </summary>
+  Public Overrides Function PostProcess() As Boolean
+    If Cancel Then Return True
+    Dim code As String = m_Form.Closing
+    m_Form.Closing = ""
+    m_Form.Close()
+    m_Form.Closing = code
+    Return True
+  End Function
+
 End Class
