@@ -152,7 +152,7 @@ End Class
 Public Class ControlEventArgs
     Inherits EventArgs
 
-    Friend m_Form As Form = Nothing
+    Friend m_Form As Control = Nothing
     Friend m_Control As Control = Nothing
 
     Sub New()
@@ -179,13 +179,13 @@ Public Class ControlEventArgs
     ''' Hidden from COM, so scripts see only Control on these arguments.
     ''' </summary>
     <ComVisible(False)> _
-    Public Property Form() As Form
+    Public Property Form() As Control
 
         Get
             Return m_Form
         End Get
 
-        Set(ByVal Value As Form)
+        Set(ByVal Value As Control)
             m_Form = Value
         End Set
 
@@ -201,7 +201,7 @@ Public Class ControlAddedEventArgs
 
     End Sub
 
-    Public Function PreProcess() As Boolean
+    Public Overrides Function PreProcess() As Boolean
 
         ' m_Form must be set before this call; while it is Nothing this throws
         ' NullReferenceException.
@@ -219,7 +219,7 @@ Public Class ControlRemovedEventArgs
 
     End Sub
 
-    Public Function PreProcess() As Boolean
+    Public Overrides Function PreProcess() As Boolean
 
         ' Same rule as above: m_Form must be assigned first.
         m_Form.ControlRemovedEventArgs = Me

@@ -350,9 +350,8 @@ End Class
 
 
 ''' <summary>
-''' The Windows Forms column style is abstract, so the parameterless constructor attaches nothing. A
-''' concrete style must be attached before any property is used, or access throws
-''' NullReferenceException.
+''' The Windows Forms column style is abstract, so the parameterless constructor attaches a text box
+''' column, the concrete style a DataGrid makes for a plain data column.
 ''' </summary>
 <DescriptionAttribute("Specifies the appearance and text formatting and behavior of a DataGrid control column. This class is abstract.") _
 , Runtime.InteropServices.ClassInterface(Runtime.InteropServices.ClassInterfaceType.AutoDual) _
@@ -366,6 +365,7 @@ Public Class DataGridColumnStyle
 
     Public Sub New()
         MyBase.New()
+        Me.Attach(New Global.System.Windows.Forms.DataGridTextBoxColumn)
     End Sub
 
     Public Sub New(ByVal DataGridColumnStyle As Global.System.Windows.Forms.DataGridColumnStyle)
@@ -440,7 +440,7 @@ End Class
 
 
 ''' <summary>
-''' Unlike the column style, this creates and attaches a new Windows Forms table style, so the
+''' Like the column style, this creates and attaches a new Windows Forms table style, so the
 ''' wrapper is usable at once.
 ''' </summary>
 <DescriptionAttribute("Represents the table drawn by the DataGrid control at run time.") _

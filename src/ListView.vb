@@ -27,10 +27,10 @@ Imports WindowsForms = System.Windows.Forms
     Private m_ItemCheckEventArgs As ItemCheckEventArgs = Nothing
 
     ''' <summary>
-    ''' Leaves m_ListView as Nothing. Attach must run before any member of this class is used.
+    ''' Creates and attaches a new ListViewEx, linked both ways as in the constructor below.
     ''' </summary>
     Sub New()
-        MyBase.New(Nothing)
+        Me.New(New ListViewEx)
     End Sub
 
     Sub New(ByVal ListView As ListViewEx)

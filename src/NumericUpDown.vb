@@ -22,10 +22,8 @@ Public Class NumericUpDown
 	Private WithEvents m_NumericUpDown As NumericUpDownEx
 	Private m_ValueChanged As String = ""
 
-	''' <summary>
-	''' Leaves no control attached, so every member fails until Attach is called.
-	''' </summary>
 	Public Sub New()
+		Attach(New NumericUpDownEx)
 	End Sub
 
 	''' <summary>
@@ -41,6 +39,7 @@ Public Class NumericUpDown
 	<ComVisible(False)> _
 	Overloads Function Attach(ByVal NumericUpDown As NumericUpDownEx) As Object
 		m_NumericUpDown = NumericUpDown
+		m_NumericUpDown.Attach(Me)
 		MyBase.Attach(m_NumericUpDown)
 		Return Nothing
 	End Function

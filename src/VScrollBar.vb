@@ -10,10 +10,8 @@ Public Class VScrollBar : Inherits ScrollBar
 
   Private m_ValueChanged As String = ""
 
-  ''' <summary>
-  ''' Leaves the native control unset until Attach is called.
-  ''' </summary>
   Sub New()
+    Attach(New VScrollBarEx)
   End Sub
 
   Sub New(VScrollBar As VScrollBarEx)
@@ -22,13 +20,10 @@ Public Class VScrollBar : Inherits ScrollBar
     MyBase.Attach(m_VScrollBar)
   End Sub
 
-  ''' <summary>
-  ''' Unlike the constructor, this does not give the native control a back-reference to this
-  ''' wrapper.
-  ''' </summary>
   <ComVisible(False)>
   Public Function Attach(VScrollBar As VScrollBarEx) As Object
     m_VScrollBar = VScrollBar
+    m_VScrollBar.Attach(Me)
     MyBase.Attach(m_VScrollBar)
   End Function
 
