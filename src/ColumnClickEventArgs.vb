@@ -23,5 +23,13 @@ public class ColumnClickEventArgs
     ''' column.
     ''' </summary>
     Private m_Column as Integer = -1
+
+    ''' <summary>
+    ''' Publishes this object on the sending ListView, so the script can read the clicked column.
+    ''' </summary>
+    Public Overrides Function PreProcess() As Boolean
+        DirectCast(Me.Sender, ListView).ColumnClickEventArgs = Me
+        Return True
+    End Function
     
 End Class

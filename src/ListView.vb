@@ -23,6 +23,7 @@ Imports WindowsForms = System.Windows.Forms
     ''' </summary>
     Private m_SelectedIndexChanged As String = ""
     Private m_ColumnClick As String = ""
+    Private m_ColumnClickEventArgs As ColumnClickEventArgs = Nothing
     Private m_ItemCheck As String = ""
     Private m_ItemCheckEventArgs As ItemCheckEventArgs = Nothing
 
@@ -206,6 +207,15 @@ Imports WindowsForms = System.Windows.Forms
         End Get
         Set(ByVal value As Boolean)
             m_ListView.HoverSelection = value
+        End Set
+    End Property
+
+    Property ColumnClickEventArgs() As ColumnClickEventArgs
+        <Description("Provides data for the ColumnClick event.")> Get
+            Return m_ColumnClickEventArgs
+        End Get
+        Set(ByVal value As ColumnClickEventArgs)
+            m_ColumnClickEventArgs = value
         End Set
     End Property
 

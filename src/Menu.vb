@@ -247,6 +247,15 @@ Public Class MenuItem
     End Set
   End Property
 
+  Public Property Popup() As String
+    <Description("Gets or sets the code to execute before a menu item's list of menu items is displayed.")> Get
+      Return m_Popup
+    End Get
+    Set(ByVal Value As String)
+      m_Popup = Value
+    End Set
+  End Property
+
 
   <ComVisible(False)> Public Sub OnOnClick(ByVal sender As Object, ByVal e As Global.System.EventArgs) Handles m_MenuItem.Click
 

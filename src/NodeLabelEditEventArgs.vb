@@ -12,8 +12,8 @@ Public Class NodeLabelEditEventArgs
     Inherits Kixforms.EventArgs
 
     ''' <summary>
-    ''' These are plain storage. The fields start False and Nothing, and this class does not act on
-    ''' CancelEdit itself.
+    ''' The fields start False and Nothing. PostProcess applies Label to the node unless CancelEdit
+    ''' is set.
     ''' </summary>
     Private m_CancelEdit As Boolean
     Private m_Label As String
@@ -77,5 +77,22 @@ Public Class NodeLabelEditEventArgs
 
         End Set
     End Property
+
+    ''' <summary>
+    ''' Publishes this object on the sending TreeView, so the script can read and cancel the edit.
+    ''' </summary>
+    Public Overrides Function PreProcess() As Boolean
+        CType(Sender, TreeView).AfterLabelEditEventArgs = Me
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The native edit was cancelled when this was queued, so the new label goes in here unless
+    ''' the script cancelled it. Label is Nothing when the edit left the text unchanged.
+    ''' </summary>
+    Public Overrides Function PostProcess() As Boolean
+        If Not m_CancelEdit AndAlso m_Label IsNot Nothing Then m_Node.Text = m_Label
+        Return True
+    End Function
 
 End Class

@@ -34,6 +34,7 @@ Public Class PropertyGrid
 
     Private WithEvents m_PropertyGrid As PropertyGridEx
     Private m_PropertyValueChanged As String = ""
+    Private m_SelectedObject As Object = Nothing
     ''' <summary>
     ''' One instance lives as long as the control and is reused for every change, so it only
     ''' ever holds the latest old value.
@@ -89,13 +90,13 @@ Public Class PropertyGrid
     <Description("Gets or sets the object for which the grid displays properties.")> _
     Public Property SelectedObject() As Object
         Get
-            Return Me.m_PropertyGrid.SelectedObject
+            Return m_SelectedObject
         End Get
         Set(ByVal value As Object)
             ' Scripts usually pass a wrapper, and its Detach yields the real object so the
             ' grid shows that object's properties. If the late-bound Detach call fails for any
-            ' reason, the value is shown as passed. The getter returns the inner object, not
-            ' the wrapper.
+            ' reason, the value is shown as passed. The getter returns the value as set.
+            m_SelectedObject = value
             Try
                 Me.m_PropertyGrid.SelectedObject = value.Detach
             Catch

@@ -24,6 +24,7 @@ Public Class TreeView : Inherits Control
    ''' native event alone.
    ''' </summary>
    Private m_AfterLabelEdit As String = ""
+   Private m_AfterLabelEditEventArgs As New NodeLabelEditEventArgs
    Private m_AfterSelect As String = ""
    ''' <summary>
    ''' These hold the data of the last queued event. The event args' PreProcess overwrites them so
@@ -87,6 +88,16 @@ Public Class TreeView : Inherits Control
      End Get
      Set(ByVal value As String)
        m_AfterSelect = value
+     End Set
+   End Property
+
+   Public Property AfterLabelEditEventArgs As NodeLabelEditEventArgs
+     <Description("Provides data for the AfterLabelEdit event.")>
+     Get
+       Return m_AfterLabelEditEventArgs
+     End Get
+     Set(value As NodeLabelEditEventArgs)
+       m_AfterLabelEditEventArgs = value
      End Set
    End Property
 
@@ -358,8 +369,8 @@ Public Class TreeView : Inherits Control
 
 
    ''' <summary>
-   ''' The native label edit is left to proceed here. The script gets copies of CancelEdit, Label
-   ''' and the node.
+   ''' Once a callback is set, the native label edit is always cancelled. The script gets copies of
+   ''' CancelEdit, Label and the node, and PostProcess applies the label unless it cancels.
    ''' </summary>
    <ComVisible(False)>
    Public Sub OnOnAfterLabelEdit(sender As Object, e As Forms.NodeLabelEditEventArgs) Handles m_TreeView.AfterLabelEdit
@@ -372,6 +383,7 @@ Public Class TreeView : Inherits Control
        ne.Label = e.Label
        ne.Node = New TreeNode(e.Node)
        System.MessageQueue.Add(ne)
+       e.CancelEdit = True
      End If
    End Sub
 

@@ -13,6 +13,11 @@ Public Class EventLoopTests
         Loop
     End Sub
 
+    ''' <summary>Raises a native event the way the control itself does, through its protected On method.</summary>
+    Friend Shared Sub Raise(ByVal native As Object, ByVal method As String, ByVal e As Object)
+        native.GetType().GetMethod(method, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(native, {e})
+    End Sub
+
     Friend Shared Sub Click(ByVal button As Kixforms.Button)
         CType(button.Detach(), Global.System.Windows.Forms.Button).PerformClick()
     End Sub
@@ -66,9 +71,7 @@ Public Class EventLoopTests
         box.KeyDown = "OnKey()"
         form.Controls.Add(box)
         form.Show()
-        Dim native As Global.System.Windows.Forms.Control = box.Detach()
-        native.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-            .Invoke(native, {New Global.System.Windows.Forms.KeyEventArgs(Global.System.Windows.Forms.Keys.F5)})
+        Raise(box.Detach(), "OnKeyDown", New Global.System.Windows.Forms.KeyEventArgs(Global.System.Windows.Forms.Keys.F5))
         Assert.Equal("OnKey()", form.DoEvents(False))
         Assert.Equal(Global.System.Windows.Forms.Keys.F5, box.KeyDownEventArgs.KeyCode)
         form.Hide()
