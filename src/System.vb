@@ -425,6 +425,9 @@ Public Class System
 	<Description("Creates a TextureBrush.")> Public Function TextureBrush(ByVal bitmap As Kixforms.Image) As Kixforms.TextureBrush
 		Return New Kixforms.TextureBrush(bitmap)
 	End Function
+	<Description("Creates a Graphics, whose FromImage draws on a bitmap.")> Public Function Graphics() As Kixforms.Graphics
+		Return New Kixforms.Graphics()
+	End Function
 	<Description("Creates a Bitmap.")> Public Function Bitmap(Optional ByVal filename As String = Nothing) As Kixforms.Bitmap
 		Return New Kixforms.Bitmap(filename)
 	End Function

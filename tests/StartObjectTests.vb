@@ -38,4 +38,12 @@ Public Class StartObjectTests
         Assert.False(form.Visible)
     End Sub
 
+    <Fact>
+    Public Sub ScriptDrawsOnABitmap()
+        Dim kix As Object = CreateObject("Kixforms.System")
+        Dim bitmap As Object = kix.Bitmap().FromSize(kix.Size(4, 4))
+        kix.Graphics().FromImage(bitmap).Clear(kix.Color().FromName("Red"))
+        Assert.Equal(Global.System.Drawing.Color.Red.ToArgb(), CType(bitmap.Detach(), Global.System.Drawing.Bitmap).GetPixel(2, 2).ToArgb())
+    End Sub
+
 End Class
