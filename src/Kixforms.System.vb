@@ -477,25 +477,25 @@ End Class ' DockPaddingEdges
     End Get
   End Property ' WindowsCodePage Get
 
-  Public ReadOnly Property BodyName() As Integer
+  Public ReadOnly Property BodyName() As String
     Get
       Return Me.oEncoding.BodyName
     End Get
   End Property ' BodyName Get
 
-  Public ReadOnly Property HeaderName() As Integer
+  Public ReadOnly Property HeaderName() As String
     Get
       Return Me.oEncoding.HeaderName
     End Get
   End Property ' HeaderName Get
 
-  Public ReadOnly Property EncodingName() As Integer
+  Public ReadOnly Property EncodingName() As String
     Get
       Return Me.oEncoding.EncodingName
     End Get
   End Property ' EncodingName Get
 
-  Public ReadOnly Property WebName() As Integer
+  Public ReadOnly Property WebName() As String
     Get
       Return Me.oEncoding.WebName
     End Get
