@@ -47,9 +47,9 @@ Public Class TCPClient
 
         If TypeOf HostNameOrIpAddress Is IpAddress Then
 
-            ' The parameter is Object so scripts can pass either kind, and this member access is
-            ' late bound. Any other argument type makes no connection.
-            pTCPclient.Connect(HostNameOrIpAddress.systemIPaddress, portNo)
+            ' The parameter is Object so scripts can pass either kind, and the cast reaches the
+            ' Friend field. Any other argument type makes no connection.
+            pTCPclient.Connect(DirectCast(HostNameOrIpAddress, IpAddress).systemIPaddress, portNo)
 
         ElseIf TypeOf HostNameOrIpAddress Is String Then
 
