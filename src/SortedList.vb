@@ -7,7 +7,7 @@ ClassInterface(ClassInterfaceType.AutoDual), _
 ProgId(""), _
 Guid("3F2A2E38-D52F-43E0-8B64-579B85CACDA5")> _
 Public Class SortedList
-    Implements Global.System.Collections.IEnumerator
+    Implements Global.System.Collections.IEnumerable, Global.System.Collections.IEnumerator
 
 #Region "class data"
     Private m_SortedList As Global.System.Collections.SortedList
@@ -48,9 +48,9 @@ Public Class SortedList
     End Property
 
     <Description("Gets the value associated with a specific key in the SortedList.")> _
-    Default ReadOnly Property Item(ByVal key As Object) As DictionaryEntry
+    Default ReadOnly Property Item(ByVal key As Object) As Object
         Get
-            Return CType(m_SortedList.Item(key), DictionaryEntry)
+            Return m_SortedList.Item(key)
         End Get
     End Property
 
@@ -68,7 +68,7 @@ Public Class SortedList
         System.OnExit(Nothing)
     End Sub
 
-    Overridable Function GetEnumerator() As Global.System.Collections.IEnumerator
+    Overridable Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
         ' The list is its own enumerator. Each call replaces the one shared enumerator, so only
         ' one enumeration can run at a time.
         m_Enumerator = m_SortedList.GetEnumerator
@@ -77,7 +77,7 @@ Public Class SortedList
 
     Public ReadOnly Property Current() As Object Implements Global.System.Collections.IEnumerator.Current
         Get
-            Return New DictionaryEntry(m_Enumerator.Current, Nothing)
+            Return New DictionaryEntry(CType(m_Enumerator.Current, Global.System.Collections.DictionaryEntry))
         End Get
     End Property
 
