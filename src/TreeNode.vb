@@ -173,7 +173,7 @@ Public Class ToolBarButton
         End Set
     End Property
 
-    Public Property ParitalPush() As Boolean
+    Public Property PartialPush() As Boolean
         <Description("Gets or sets a value indicating whether a toggle-style toolbar button is partially pushed.")> _
        Get
             Return m_ToolBarButton.PartialPush
