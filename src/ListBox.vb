@@ -275,13 +275,13 @@ End Class
     DisplayMemberPropertyInfo = Nothing
     ItemText = ""
 
-    '// If no DisplayMember property, get ItemText by calling ToString
-    ItemText = Me.Items(e.Index).ToString
+    '// Get ItemText as the list shows it, through DisplayMember (a bound DataRowView included)
+    ItemText = Me.GetItemText(Me.Items(e.Index))
 
     '// If DisplayMemeber property, get reference ad ItemText value
     PropertyInfo = ItemType.GetProperty(Me.DisplayMember)
-    ' A DisplayMember that names a property of the item replaces the ToString text. A name the
-    ' item type lacks leaves the ToString text.
+    ' A DisplayMember that names a property of the item's type replaces that text. A name the
+    ' item type lacks leaves the GetItemText text.
     If Not PropertyInfo Is Nothing Then
       Dim tmp As Object = PropertyInfo.GetValue(Me.Items(e.Index), Nothing)
       ' CType converts a value that is not a String. A value that cannot be converted throws out
