@@ -8,23 +8,19 @@ Friend Class SizeConverter
     Inherits ArrayConverter
 
     Sub New()
-        Console.WriteLine(">>NEW<<<")
     End Sub
 
     Overrides Function CanConvertFrom(ByVal context As ITypeDescriptorContext, ByVal sourceType As Global.System.Type) As Boolean
-        Console.WriteLine(">>>TRACE<<<")
         ' Reports True for every source type. Only strings are handled here; other values go to
         ' ArrayConverter.
         Return True
     End Function
 
     Public Overrides Function ConvertTo(ByVal context As ITypeDescriptorContext, ByVal cultureInfo As Global.System.Globalization.CultureInfo, ByVal value As Object, ByVal destinationType As Global.System.Type) As Object
-        Console.WriteLine("robin")
-
         ' Every conversion to String is answered here. Other destination types go to the base
         ' converter.
         If destinationType.Equals(GetType(String)) Then
-            Return "Robin"
+            Return value.Width & ", " & value.Height
         End If
 
         Return MyBase.ConvertTo(context, cultureInfo, value, destinationType)
@@ -40,9 +36,9 @@ Friend Class SizeConverter
 
     Public Overrides Function ConvertFrom(ByVal context As ITypeDescriptorContext, ByVal cultureInfo As Global.System.Globalization.CultureInfo, ByVal value As Object) As Object
         If TypeOf value Is String Then
-            Console.WriteLine("ConvertFrom")
             Dim s() As String = CType(value, String).Split(",")
             Try
+                Return New Size(CInt(s(0)), CInt(s(1)))
             Catch
                 Throw New InvalidCastException(CType(value, String))
             End Try
