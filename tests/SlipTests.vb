@@ -77,8 +77,7 @@ Public Class SlipTests
     Private Shared Function DrawnRow(ByVal box As Kixforms.ListBox) As String
         Dim native As Windows.Forms.ListBox = box.Detach()
         Using bitmap As New Drawing.Bitmap(120, native.ItemHeight), g As Drawing.Graphics = Drawing.Graphics.FromImage(bitmap)
-            native.GetType().GetMethod("OnDrawItem", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic) _
-                .Invoke(native, {New Windows.Forms.DrawItemEventArgs(g, native.Font, New Drawing.Rectangle(0, 0, 120, native.ItemHeight), 0, Windows.Forms.DrawItemState.None)})
+            EventLoopTests.Raise(native, "OnDrawItem", New Windows.Forms.DrawItemEventArgs(g, native.Font, New Drawing.Rectangle(0, 0, 120, native.ItemHeight), 0, Windows.Forms.DrawItemState.None))
             Dim png As New IO.MemoryStream()
             bitmap.Save(png, Drawing.Imaging.ImageFormat.Png)
             Return Convert.ToBase64String(png.ToArray())
