@@ -31,9 +31,7 @@ Public Class NumericUpDown
 	''' class gets the same control.
 	''' </summary>
 	Public Sub New(ByVal NumericUpDown As NumericUpDownEx)
-		m_NumericUpDown = NumericUpDown
-		m_NumericUpDown.Attach(Me)
-		MyBase.Attach(m_NumericUpDown)
+		Attach(NumericUpDown)
 	End Sub
 
 	<ComVisible(False)> _

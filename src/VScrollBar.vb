@@ -15,9 +15,7 @@ Public Class VScrollBar : Inherits ScrollBar
   End Sub
 
   Sub New(VScrollBar As VScrollBarEx)
-    m_VScrollBar = VScrollBar
-    m_VScrollBar.Attach(Me)
-    MyBase.Attach(m_VScrollBar)
+    Attach(VScrollBar)
   End Sub
 
   <ComVisible(False)>
