@@ -284,6 +284,9 @@ Public Class System
 	<Description("Creates a RichTextBox.")> Public Function RichTextBox() As Kixforms.RichTextBox
 		Return New Kixforms.RichTextBox()
 	End Function
+	<Description("Creates a ListItem.")> Public Function ListItem(Optional ByVal text As String = Nothing, Optional ByVal value As Object = Nothing) As Kixforms.ListItem
+		Return New Kixforms.ListItem(text, value)
+	End Function
 	<Description("Creates a ComboBox.")> Public Function ComboBox() As Kixforms.ComboBox
 		Return New Kixforms.ComboBox()
 	End Function
@@ -338,6 +341,9 @@ Public Class System
 	<Description("Creates a ListViewItem.")> Public Function ListViewItem(Optional ByVal text As String = Nothing, Optional ByVal imageIndex As Integer = Nothing) As Kixforms.ListViewItem
 		Return New Kixforms.ListViewItem(text, imageIndex)
 	End Function
+	<Description("Creates a ListViewSubItem.")> Public Function ListViewSubItem(Optional ByVal text As String = Nothing) As Kixforms.ListViewSubItem
+		Return New Kixforms.ListViewSubItem(text)
+	End Function
 	<Description("Creates a ColumnHeader.")> Public Function ColumnHeader(Optional ByVal text As String = Nothing, Optional ByVal width As Integer = 60, Optional ByVal alignment As HorizontalAlignment = HorizontalAlignment.Left) As Kixforms.ColumnHeader
 		Return New Kixforms.ColumnHeader(text, width, alignment)
 	End Function
@@ -355,6 +361,9 @@ Public Class System
 	End Function
 	<Description("Creates a DataGrid.")> Public Function DataGrid() As Kixforms.DataGrid
 		Return New Kixforms.DataGrid()
+	End Function
+	<Description("Creates a DataGridCell.")> Public Function DataGridCell(Optional ByVal rowNumber As Integer = 0, Optional ByVal columnNumber As Integer = 0) As Kixforms.DataGridCell
+		Return New Kixforms.DataGridCell(rowNumber, columnNumber)
 	End Function
 	<Description("Creates a DataGridTableStyle.")> Public Function DataGridTableStyle() As Kixforms.DataGridTableStyle
 		Return New Kixforms.DataGridTableStyle()
