@@ -45,6 +45,7 @@ public class ComboBoxObjectCollection
 			Return m_ComboBoxObjectCollection.Item(index)
  		End Get
 		Set(ByVal Value as Object)
+			m_ComboBoxObjectCollection.Item(index) = Value
 		End Set
  	End Property
 

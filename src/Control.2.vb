@@ -207,6 +207,7 @@ Public Class ListViewSubItemCollection
       Item = New ListViewSubItem(m_ListViewSubItemCollection(index))
     End Get
     Set(ByVal Value As ListViewSubItem)
+      m_ListViewSubItemCollection(index) = Value.Detach
 
     End Set
   End Property

@@ -43,6 +43,7 @@ Imports System.Runtime.InteropServices
       Return m_ListBoxObjectCollection.Item(index)
     End Get
     Set(ByVal Value As Object)
+      m_ListBoxObjectCollection.Item(index) = Value
     End Set
   End Property
   ''' <summary>

@@ -21,13 +21,10 @@ Imports System.Runtime.InteropServices
   '//ListControl
   Public Property DataSource() As Object
     <Description("Gets or sets the data source for this ListControl object.")> Get
-      Try
-        ' A source set as a wrapper is stored unwrapped and is returned as its wrapper through
-        ' IConnect. Any other source fails the cast and is returned as stored.
-        Return CType(m_ListControl.DataSource, IConnect).Detach
-      Catch
-        Return m_ListControl.DataSource
-      End Try
+      ' A source set as a wrapper is stored unwrapped. A DataView, DataTable, DataSet or ArrayList
+      ' is returned in a new wrapper of its kind, as DataGrid does. Any other source is returned as
+      ' stored.
+      Return If(ParseDataSource(m_ListControl.DataSource), m_ListControl.DataSource)
     End Get
     Set(ByVal Value As Object)
       ' If the assignment in the Catch below also throws, the control is left with no data source.

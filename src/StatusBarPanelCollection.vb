@@ -66,6 +66,7 @@ Public Class StatusBarPanelCollection
             Return New StatusBarPanel(m_StatusBarPanelCollection.Item(Index))
         End Get
         Set(ByVal Value As StatusBarPanel)
+            m_StatusBarPanelCollection.Item(Index) = Value.Detach
         End Set
     End Property
 

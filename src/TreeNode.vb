@@ -64,6 +64,7 @@ Inherits CollectionBase
             Return New ToolBarButton(m_ToolBarButtonCollection.Item(Index))
         End Get
         Set(ByVal Value As ToolBarButton)
+            m_ToolBarButtonCollection.Item(Index) = Value.Detach
         End Set
     End Property
 

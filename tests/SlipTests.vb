@@ -122,4 +122,43 @@ Public Class SlipTests
         Assert.Equal("", output.ToString())
     End Sub
 
+    <Fact>
+    Public Sub ItemSettersReplaceTheShownItem()
+        Dim kix As Object = CreateObject("Kixforms.System")
+        Dim list As Object = kix.ListBox()
+        Dim combo As Object = kix.ComboBox()
+        Dim bar As Object = kix.StatusBar()
+        Dim tools As Object = kix.ToolBar()
+        Dim item As Object = kix.ListViewItem("a")
+        For Each collection As Object In {list.Items, combo.Items}
+            collection.Add("a")
+            collection.Add("b")
+            collection.Item(1) = "c"
+            Assert.Equal("c", collection.Item(1))
+        Next
+        bar.Panels.Add(kix.StatusBarPanel("a"))
+        bar.Panels.Item(0) = kix.StatusBarPanel("c")
+        tools.Buttons.Add(kix.ToolBarButton("a"))
+        tools.Buttons.Item(0) = kix.ToolBarButton("c")
+        item.SubItems.Add(kix.ListViewSubItem("b"))
+        item.SubItems.Item(1) = kix.ListViewSubItem("c")
+        Assert.Equal("c", CType(combo.Detach(), Windows.Forms.ComboBox).Items(1))
+        Assert.Equal("c", CType(bar.Detach(), Windows.Forms.StatusBar).Panels(0).Text)
+        Assert.Equal("c", CType(tools.Detach(), Windows.Forms.ToolBar).Buttons(0).Text)
+        Assert.Equal("c", CType(item.Detach(), Windows.Forms.ListViewItem).SubItems(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub BoundListBoxGivesBackTheLibrarysTable()
+        Dim kix As Object = CreateObject("Kixforms.System")
+        Dim table As Object = kix.DataTable()
+        table.Columns.AddItem("Name")
+        table.Rows.Add(table.NewRow())
+        Dim list As Object = kix.ListBox()
+        list.DataSource = table
+        Dim source As Object = list.DataSource
+        Assert.IsType(Of Kixforms.DataTable)(source)
+        Assert.Equal(1, source.Rows.Count)
+    End Sub
+
 End Class
