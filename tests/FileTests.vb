@@ -15,4 +15,15 @@ Public Class FileTests
         Global.System.IO.File.Delete(path)
     End Sub
 
+    <Fact>
+    Public Sub ProcessOutputIsReadBack()
+        Dim kix As Object = CreateObject("Kixforms.System")
+        Dim info As Object = kix.ProcessStartInfo("echo", "two words")
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        Dim process As Object = kix.Process()
+        process.StartInfo = info
+        Assert.Equal("two words", process.Start().StandardOutput.ReadToEnd().Trim())
+    End Sub
+
 End Class
