@@ -284,11 +284,11 @@ Public Class DataColumnCollection
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
 
-        ' Returning Me means there is one enumeration state per collection object. Starting a
-        ' second For Each, even a nested one, replaces the enumerator the first loop is using.
+        ' Each For Each gets its own copy of this object holding a new enumerator, so a nested
+        ' loop over the same collection leaves the outer one in place.
         m_Enumerator = m_DataColumnCollection.GetEnumerator
 
-        Return Me
+        Return MemberwiseClone()
 
     End Function
 

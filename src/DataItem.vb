@@ -51,11 +51,11 @@ Public Class DataItem
     <ComponentModel.Description("")> _
     Public Property Value() As Object
         Get
-            ' Only an Integer ordinal or a String column name is read. A Nothing index or any
-            ' other type, such as Long or Double, returns Nothing.
+            ' A number of any type is read as an ordinal and a String as a column name. A Nothing
+            ' index, or any other type, returns Nothing.
             If Not (m_Index Is Nothing) Then
-                If m_Index.GetType Is GetType(Integer) Then
-                    Return m_DataRow(CType(m_Index, Integer))
+                If IsNumeric(m_Index) AndAlso m_Index.GetType IsNot GetType(String) Then
+                    Return m_DataRow(CInt(m_Index))
                 ElseIf m_Index.GetType Is GetType(String) Then
                     Return m_DataRow(CType(m_Index, String))
                 End If

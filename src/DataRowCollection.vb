@@ -4,9 +4,8 @@ Imports System.ComponentModel
 Imports System.Collections
 
 ''' <summary>
-''' Acts as its own enumerator. GetEnumerator replaces the inner enumerator and returns this object,
-''' so a nested For Each over the same instance shares the outer loop's position. DataTable.Rows
-''' builds a new instance on each read, so separate reads do not interfere.
+''' Acts as its own enumerator. GetEnumerator returns a copy of this object with a new inner
+''' enumerator, so a nested For Each over the same instance keeps the outer loop's position.
 ''' </summary>
 <ComponentModel.Description("Represents a collection of rows for a DataTable.") _
 , Runtime.InteropServices.ClassInterface(Runtime.InteropServices.ClassInterfaceType.AutoDual) _
@@ -126,7 +125,8 @@ Public Class DataRowCollection
         Me.m_Enumerator = Me.m_DataRowCollection.GetEnumerator()
 
 
-        Return Me
+        ' A copy of this object holds the new enumerator, so nested loops keep their own.
+        Return MemberwiseClone()
 
     End Function
 

@@ -54,7 +54,7 @@ Public Class DataSet
     End Function
 
     <ComponentModel.Description("")> _
-    Function ReadXml(ByVal filename As String, Optional ByVal mode As XmlReadMode = XmlReadMode.IgnoreSchema) As XmlReadMode
+    Function ReadXml(ByVal filename As String, Optional ByVal mode As XmlReadMode = XmlReadMode.Auto) As XmlReadMode
         Return Me.m_DataSet.ReadXml(CType(filename, String), CType(mode, XmlReadMode))
     End Function
 

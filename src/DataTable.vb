@@ -64,7 +64,7 @@ Public Class DataTable
         Get
             Dim _DataColumn As DataColumn
             Dim _DataColumnInternal As Global.System.Data.DataColumn = Nothing
-            If TypeOf index Is Integer Then
+            If IsNumeric(index) AndAlso Not TypeOf index Is String Then
                 _DataColumnInternal = Me.m_DataTable.Columns.Item(CInt(index))
 
             Else
@@ -146,8 +146,10 @@ Public Class DataTable
 
         Dim _DataTableCopy As Global.System.Data.DataTable = m_DataTable.Copy()
         Dim _DataRow As Global.System.Data.DataRow
+        ' Rows marked deleted are taken too, so their pending deletion survives the reorder. The
+        ' table is cleared only once the expression has been accepted.
+        Dim _DataRowArray() As Global.System.Data.DataRow = _DataTableCopy.Select(Nothing, expression, Global.System.Data.DataViewRowState.CurrentRows Or Global.System.Data.DataViewRowState.Deleted)
         m_DataTable.Clear()
-        Dim _DataRowArray() As Global.System.Data.DataRow = _DataTableCopy.Select(Nothing, expression)
         For Each _DataRow In _DataRowArray
             ' ImportRow keeps each row's state and its original and current values, so pending
             ' changes survive the reorder.

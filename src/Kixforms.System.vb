@@ -70,12 +70,13 @@ Imports System.Runtime.InteropServices
   End Property
 
   ''' <summary>
-  ''' The collection serves as its own enumerator, so one wrapper supports one enumeration at a
-  ''' time. Calling GetEnumerator again replaces the state of any loop still running.
+  ''' The collection serves as its own enumerator. Each GetEnumerator call returns a copy with
+  ''' its own state, so a loop still running keeps its place.
   ''' </summary>
   Public Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
     Me.m_Enumerator = Me.m_DataTableCollection.GetEnumerator()
-    Return Me
+    ' A copy of this object holds the new enumerator, so nested loops keep their own.
+    Return MemberwiseClone()
   End Function
 
   Public ReadOnly Property Current() As Object Implements Global.System.Collections.IEnumerator.Current
@@ -218,7 +219,8 @@ End Class ' DataTableCollection
   ''' </summary>
   <Description("Gets an enumerator for this DataView.")> Public Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
     Me.m_Enumerator = Me.m_DataView.GetEnumerator
-    Return Me
+    ' A copy of this object holds the new enumerator, so nested loops keep their own.
+    Return MemberwiseClone()
   End Function ' GetEnumerator
 
   Public ReadOnly Property Current() As Object Implements Global.System.Collections.IEnumerator.Current

@@ -69,10 +69,10 @@ Public Class SortedList
     End Sub
 
     Overridable Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
-        ' The list is its own enumerator. Each call replaces the one shared enumerator, so only
-        ' one enumeration can run at a time.
+        ' Each call hands out a copy of the list holding a new enumerator, so enumerations can
+        ' run side by side.
         m_Enumerator = m_SortedList.GetEnumerator
-        Return Me
+        Return MemberwiseClone()
     End Function
 
     Public ReadOnly Property Current() As Object Implements Global.System.Collections.IEnumerator.Current

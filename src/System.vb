@@ -190,10 +190,10 @@ Public Class [ArrayList]
 	
     ' This is used to implement the IEnumerable and IEnumerator interfaces
     Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        ' Because we support just one enumeration on this object, remember the
-        ' current state, return Me, then start over from the initial value
+        ' Each enumeration gets a copy of this object holding a new enumerator, so nested
+        ' loops over the same collection keep their own place
         m_Enumerator = m_ArrayList.GetEnumerator()
-        Return Me
+        Return MemberwiseClone()
     End Function
 	
     ReadOnly Property Current() As Object Implements IEnumerator.Current
