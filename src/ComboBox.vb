@@ -113,10 +113,10 @@ Public Class ComboBox
                  "lipboard.")> _
     Public Sub Paste()
         Dim clip As Global.System.Windows.Forms.IDataObject = Global.System.Windows.Forms.Clipboard.GetDataObject()
-        ' Only text on the clipboard is used, and it is assigned to the control's Text. Other
-        ' clipboard formats leave the text unchanged.
+        ' Only text on the clipboard is used, and it replaces the selected text. Other clipboard
+        ' formats leave the text unchanged.
         If (clip.GetDataPresent(Global.System.Windows.Forms.DataFormats.Text)) Then _
-            m_ComboBox.Text = CType(clip.GetData(Global.System.Windows.Forms.DataFormats.Text), String)
+            m_ComboBox.SelectedText = CType(clip.GetData(Global.System.Windows.Forms.DataFormats.Text), String)
         ' Runs whether or not any text was pasted.
         System.OnExit(Nothing)
     End Sub

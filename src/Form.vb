@@ -71,8 +71,8 @@ Public Class Form
     <Global.System.ComponentModel.Description("Gets or sets the button on the form that is clicked when the user presses the ENTER key.")> _
     Get
       ' The native AcceptButton must implement IConnect, or DirectCast throws. Its Detach gives
-      ' back the script-side wrapper.
-      Return DirectCast(m_Form.AcceptButton, [Global].IConnect).Detach()
+      ' back the script-side wrapper; with no accept button this gives Nothing.
+      Return DirectCast(m_Form.AcceptButton, [Global].IConnect)?.Detach()
     End Get
     Set(ByVal Value As Control)
       m_Form.AcceptButton = Value.Detach()
@@ -131,7 +131,7 @@ Public Class Form
   Public Property CancelButton() As Control
     <Global.System.ComponentModel.Description("Gets or sets the button control that is clicked when the user presses the ESC key.")> _
     Get
-      Return DirectCast(m_Form.CancelButton, [Global].IConnect).Detach()
+      Return DirectCast(m_Form.CancelButton, [Global].IConnect)?.Detach()
     End Get
     Set(ByVal Value As Control)
       m_Form.CancelButton = Value.Detach()
@@ -409,7 +409,8 @@ Public Class Form
     <Global.System.ComponentModel.Description("Gets or sets the form that owns this form.")> _
     Get
       ' Requires an owner created through FormEx, whose back-reference gives the wrapping Form.
-      Return DirectCast(DirectCast(m_Form.Owner, FormEx).Detach(), Form)
+      ' A form with no owner gives Nothing.
+      Return DirectCast(DirectCast(m_Form.Owner, FormEx)?.Detach(), Form)
     End Get
     Set(ByVal Value As Form)
       m_Form.Owner = Value.Detach()
@@ -420,8 +421,9 @@ Public Class Form
   Public Overrides Property Parent() As Object
     <Global.System.ComponentModel.Description("Gets or sets the form that owns this form.")> _
     Get
-      ' The getter reports Owner, but the setter below does not assign Owner.
-      Return DirectCast(m_Form.Owner, FormEx).Detach()
+      ' The getter reports Owner, as the description says, and Nothing for a form with no owner.
+      ' The setter below does not assign Owner.
+      Return DirectCast(m_Form.Owner, FormEx)?.Detach()
     End Get
     Set(ByVal Value As Object)
       ' Value must be a wrapper whose Detach returns a Windows Forms Control. Reading Handle

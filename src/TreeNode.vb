@@ -473,19 +473,17 @@ Public Class TreeNode
     Public ReadOnly Property Parent() As TreeNode
         <Description("Gets the parent tree node of the current tree node.")> _
         Get
-            ' At a root node t is Nothing, so the constructor's Nothing branch wraps a new,
-            ' unattached node. The result is never Nothing, even at the top of the tree.
+            ' At a root node t is Nothing, and so is the result, so a walk up the tree ends there.
             Dim t As Global.System.Windows.Forms.TreeNode = m_TreeNode.Parent
-            Return New TreeNode(t)
+            Return If(t Is Nothing, Nothing, New TreeNode(t))
         End Get
     End Property
 
     Public ReadOnly Property NextVisibleNode() As TreeNode
         <Description("Gets the next visible tree node.")> _
          Get
-            ' At the last visible node the Forms value is Nothing, so this wraps a new, unattached
-            ' node rather than returning Nothing.
-            Return New TreeNode(m_TreeNode.NextVisibleNode)
+            ' At the last visible node the Forms value is Nothing, and so is the result.
+            Return If(m_TreeNode.NextVisibleNode Is Nothing, Nothing, New TreeNode(m_TreeNode.NextVisibleNode))
         End Get
     End Property
 
@@ -493,9 +491,8 @@ Public Class TreeNode
     Public ReadOnly Property PrevVisibleNode() As TreeNode
         <Description("Gets the previous visible tree node.")> _
         Get
-            ' At the first visible node this likewise wraps a new, unattached node instead of
-            ' returning Nothing.
-            Return New TreeNode(m_TreeNode.PrevVisibleNode)
+            ' At the first visible node this likewise gives Nothing.
+            Return If(m_TreeNode.PrevVisibleNode Is Nothing, Nothing, New TreeNode(m_TreeNode.PrevVisibleNode))
         End Get
     End Property
 

@@ -138,4 +138,37 @@ Public Class ControlTests
         Assert.Equal("Your name", tips.GetToolTip(name))
     End Sub
 
+    <Fact>
+    Public Sub ComboBoxPasteReplacesOnlyTheSelection()
+        Dim combo As Object = CreateObject("Kixforms.System").ComboBox()
+        combo.Text = "hello world"
+        combo.SelectionStart = 6
+        combo.SelectionLength = 5
+        Windows.Forms.Clipboard.SetText("there")
+        combo.Paste()
+        Assert.Equal("hello there", combo.Text)
+    End Sub
+
+    <Fact>
+    Public Sub WalkingATreeEndsAtTheRootAndTheLastNode()
+        Dim kix As Object = CreateObject("Kixforms.System")
+        Dim tree As Object = kix.TreeView()
+        Dim root As Object = tree.Nodes.Add(kix.TreeNode("root"))
+        Dim leaf As Object = root.Nodes.Add(kix.TreeNode("leaf"))
+        root.Expand()
+        Assert.Equal("root", leaf.Parent.Text)
+        Assert.Null(root.Parent)
+        Assert.Null(leaf.NextVisibleNode)
+        Assert.Null(root.PrevVisibleNode)
+    End Sub
+
+    <Fact>
+    Public Sub AFormWithoutButtonsOwnerOrParentGivesNothing()
+        Dim form As Object = CreateObject("Kixforms.System").Form()
+        Assert.Null(form.AcceptButton)
+        Assert.Null(form.CancelButton)
+        Assert.Null(form.Owner)
+        Assert.Null(form.Parent)
+    End Sub
+
 End Class
