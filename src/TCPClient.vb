@@ -20,10 +20,9 @@ Public Class TCPClient
 
             pTCPclient = New Global.System.Net.Sockets.TcpClient(tmpHostName, port)
 
-        ElseIf port = 0 And HostName = Nothing Then
+        Else
 
-            ' VB treats an empty string as equal to Nothing here. So no arguments, or port 0 with
-            ' an empty host, creates an unconnected client for Connect.
+            ' Without both a host and a port, the client is made unconnected, for Connect.
             pTCPclient = New Global.System.Net.Sockets.TcpClient
         End If
 

@@ -44,6 +44,10 @@ Public Class SlipTests
             Assert.True(Soon(Function() stream.DataAvailable))
             Assert.Equal("hi", utf8.GetString(stream.Read(0, 2)))
             served.Close()
+            Dim named As Object = kix.TCPClient("127.0.0.1")
+            named.Connect("127.0.0.1", port)
+            Assert.True(Soon(Function() listener.Pending()))
+            named.Close()
         Finally
             client.Close()
             listener.Stop()
