@@ -17,9 +17,14 @@ Public Class Sound
     Sub New()
     End Sub
 
+    ''' <summary>
+    ''' Keeps the sound PlayResource plays from memory pinned while it may still be playing.
+    ''' </summary>
+    Private Shared m_Playing As GCHandle
+
     Private Declare Function mciSendString Lib "Winmm.dll" Alias "mciSendStringA" _
   (ByVal lpstrCommand As String, ByVal lpstrReturnString As String, _
-  ByVal uReturnLength As Long, ByVal hwndCallback As Long) As Long
+  ByVal uReturnLength As Integer, ByVal hwndCallback As IntPtr) As Integer
 
     ''' <summary>
     ''' Declare Auto binds the Unicode PlaySound on current Windows, so paths with non-ANSI
@@ -63,7 +68,13 @@ Public Class Sound
 
         ReDim byte_lanes(resource_.Length)
         resource_.Read(byte_lanes, 0, resource_.Length)
+        resource_.Close()
+        ' Playing goes on after the call returns, so the bytes stay pinned until the next sound
+        ' from memory replaces this one.
+        Dim previous As GCHandle = m_Playing
+        m_Playing = GCHandle.Alloc(byte_lanes, GCHandleType.Pinned)
         PlaySound(byte_lanes, 0, SND_MEMORY Or SND_ASYNC)
+        If previous.IsAllocated Then previous.Free()
     End Sub
 
     Sub PlaySystem(ByVal name As String)
