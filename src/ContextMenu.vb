@@ -21,8 +21,9 @@ Public Class ContextMenu
 
 	<ComVisible(False)> _
     Public Shadows Function Attach(ByVal obj as Object) as Object
-		' Updates only this class's reference. The Menu base keeps the menu given at construction.
+		' The Menu base takes the same menu, as in the constructors.
 		m_ContextMenu = CType(obj, Global.System.Windows.Forms.ContextMenu)
+		mybase.Attach(m_ContextMenu)
     End Function
 
 	<ComVisible(False)> _

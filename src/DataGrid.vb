@@ -176,14 +176,14 @@ Public Class DataGrid
 
         End Get
         Set(ByVal value As Object)
-            ' Any exception here leads to the plain assignment in the Catch, including one the
-            ' grid raises while binding. Wrappers such as DataSet and DataTable implement
-            ' IConnect, so their ADO.NET object is bound rather than the wrapper. Any other value,
-            ' or Nothing, makes the cast or the Detach call throw and is then bound as given.
+            ' Wrappers such as DataSet and DataTable implement IConnect, so their ADO.NET object is
+            ' bound rather than the wrapper, and an error the grid raises while binding it reaches
+            ' the caller. Any other value, or Nothing, makes the cast or the Detach call throw and
+            ' is then bound as given.
             Try
                 Me.m_DataGrid.DataSource = CType(CType(value, IConnect).Detach(), Object)
 
-            Catch e As Exception
+            Catch e As Exception When Not TypeOf value Is IConnect
                 Me.m_DataGrid.DataSource = CType(value, Object)
 
             End Try

@@ -290,7 +290,9 @@ End Class
     End If
 
     ' The text starts at the row's top-left corner, in the list box font.
-    e.Graphics.DrawString(ItemText, Me.Font, New Drawing.SolidBrush(ForeColor), e.Bounds.X, e.Bounds.Y)
+    Using brush As New Drawing.SolidBrush(ForeColor)
+      e.Graphics.DrawString(ItemText, Me.Font, brush, e.Bounds.X, e.Bounds.Y)
+    End Using
 
   End Sub
 End Class

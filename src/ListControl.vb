@@ -30,10 +30,11 @@ Imports System.Runtime.InteropServices
       ' If the assignment in the Catch below also throws, the control is left with no data source.
       m_ListControl.DataSource = Nothing
       Try
-        ' Wrappers are unwrapped to the object they hold. Any other value, including Nothing,
-        ' fails the cast and is bound as given.
+        ' Wrappers are unwrapped to the object they hold, and an error in binding that object
+        ' reaches the caller. Any other value, including Nothing, fails the cast and is bound as
+        ' given.
         m_ListControl.DataSource = CType(Value, IConnect).Detach
-      Catch
+      Catch When Not TypeOf Value Is IConnect
         m_ListControl.DataSource = Value
       End Try
       OnExit(Nothing)
