@@ -123,7 +123,7 @@ Public Class Control
     Public Overridable Sub BeginUpdate()
         ' Drawing stays suspended until EndUpdate sends the same message with -1, so every
         ' BeginUpdate must be followed by an EndUpdate.
-        SendMessage(m_Control.Handle, 11, 0, 0)
+        SendMessage(m_Control.Handle, WM_SETREDRAW, 0, 0)
         OnExit(Nothing)
     End Sub
 
@@ -347,7 +347,7 @@ Public Class Control
     Public Overridable Sub EndUpdate()
         ' After drawing resumes, Invalidate forces a repaint, because nothing was drawn while
         ' updates were suspended.
-        SendMessage(m_Control.Handle, 11, -1, 0)
+        SendMessage(m_Control.Handle, WM_SETREDRAW, -1, 0)
         m_Control.Invalidate()
         OnExit(Nothing)
     End Sub

@@ -11,9 +11,9 @@ Imports System.Runtime.InteropServices
 Public Class TreeViewEventArgs : Inherits EventArgs
 
   ''' <summary>
-  ''' 0 is TreeViewAction.Unknown, which stays until a handler copies in the real action.
+  ''' Unknown stays until a handler copies in the real action.
   ''' </summary>
-  Private m_Action As Windows.Forms.TreeViewAction = 0
+  Private m_Action As Windows.Forms.TreeViewAction = Windows.Forms.TreeViewAction.Unknown
   Private m_Node As TreeNode = Nothing
 
 
