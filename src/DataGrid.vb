@@ -66,7 +66,7 @@ Public Class DataGrid
 
         End Get
         Set(ByVal value As Color)
-            Me.m_DataGrid.BackgroundColor = CType(value, Color).Detach()
+            Me.m_DataGrid.BackgroundColor = value.Detach()
             System.OnExit(Nothing)
         End Set
     End Property
@@ -79,7 +79,7 @@ Public Class DataGrid
 
         End Get
         Set(ByVal value As Color)
-            Me.m_DataGrid.CaptionBackColor = CType(value, Color).Detach()
+            Me.m_DataGrid.CaptionBackColor = value.Detach()
             System.OnExit(Nothing)
         End Set
     End Property
@@ -122,7 +122,7 @@ Public Class DataGrid
 
         End Get
         Set(ByVal value As DataGridCell)
-            Me.m_DataGrid.CurrentCell = CType(value, DataGridCell).Detach()
+            Me.m_DataGrid.CurrentCell = value.Detach()
             System.OnExit(Nothing)
         End Set
     End Property
@@ -181,10 +181,10 @@ Public Class DataGrid
             ' the caller. Any other value, or Nothing, makes the cast or the Detach call throw and
             ' is then bound as given.
             Try
-                Me.m_DataGrid.DataSource = CType(CType(value, IConnect).Detach(), Object)
+                Me.m_DataGrid.DataSource = CType(value, IConnect).Detach()
 
             Catch e As Exception When Not TypeOf value Is IConnect
-                Me.m_DataGrid.DataSource = CType(value, Object)
+                Me.m_DataGrid.DataSource = value
 
             End Try
             System.OnExit(Nothing)
@@ -202,7 +202,7 @@ Public Class DataGrid
     <DescriptionAttribute("Gets a value indicating whether a specified row is selected.")> _
     Function IsSelected(ByVal row As Integer) As Boolean
 
-        Return CType(Me.m_DataGrid.IsSelected(row), Boolean)
+        Return Me.m_DataGrid.IsSelected(row)
     End Function
 
 
@@ -224,7 +224,7 @@ Public Class DataGrid
 
         ' There is no fallback here. The source must implement IConnect, or the cast or the Detach
         ' call throws. The function always returns Nothing.
-        Me.m_DataGrid.SetDataBinding(CType(CType(source, IConnect).Detach(), Object), member)
+        Me.m_DataGrid.SetDataBinding(CType(source, IConnect).Detach(), member)
         System.OnExit(Nothing)
     End Function
 
@@ -395,7 +395,7 @@ Public Class DataGridColumnStyle
 
         End Get
         Set(ByVal value As HorizontalAlignment)
-            Me.m_DataGridColumnStyle.Alignment = CType(value, HorizontalAlignment)
+            Me.m_DataGridColumnStyle.Alignment = value
 
         End Set
     End Property
@@ -407,7 +407,7 @@ Public Class DataGridColumnStyle
 
         End Get
         Set(ByVal value As String)
-            Me.m_DataGridColumnStyle.HeaderText = CType(value, String)
+            Me.m_DataGridColumnStyle.HeaderText = value
 
         End Set
     End Property
@@ -419,7 +419,7 @@ Public Class DataGridColumnStyle
 
         End Get
         Set(ByVal value As String)
-            Me.m_DataGridColumnStyle.MappingName = CType(value, String)
+            Me.m_DataGridColumnStyle.MappingName = value
 
         End Set
     End Property
@@ -431,7 +431,7 @@ Public Class DataGridColumnStyle
 
         End Get
         Set(ByVal value As Integer)
-            Me.m_DataGridColumnStyle.Width = CType(value, Integer)
+            Me.m_DataGridColumnStyle.Width = value
 
         End Set
     End Property
@@ -497,7 +497,7 @@ Public Class DataGridTableStyle
 
         End Get
         Set(ByVal value As String)
-            Me.m_DataGridTableStyle.MappingName = CType(value, String)
+            Me.m_DataGridTableStyle.MappingName = value
 
         End Set
     End Property

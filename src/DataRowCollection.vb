@@ -49,7 +49,7 @@ Public Class DataRowCollection
 
         ' ADO.NET throws if the row already belongs to this or another table, so create it with
         ' NewRow on the same table. Returns the wrapper that was passed in.
-        Me.m_DataRowCollection.Add(CType(row, DataRow).Detach())
+        Me.m_DataRowCollection.Add(row.Detach())
 
         Return row
     End Function
@@ -64,21 +64,21 @@ Public Class DataRowCollection
     <ComponentModel.Description("")> _
     Function InsertAt(ByVal row As DataRow, ByVal index As Integer) As DataRow
 
-        Me.m_DataRowCollection.InsertAt(CType(row, DataRow).Detach(), index)
+        Me.m_DataRowCollection.InsertAt(row.Detach(), index)
         Return row
     End Function
 
     <ComponentModel.Description("Removes a DataRow from the collection.")> _
     Sub Remove(ByVal row As DataRow)
 
-        Me.m_DataRowCollection.Remove(CType(row, DataRow).Detach())
+        Me.m_DataRowCollection.Remove(row.Detach())
 
     End Sub
 
     <ComponentModel.Description("Removes the row at the specified index from the collection.")> _
     Sub RemoveAt(ByVal index As Integer)
 
-        Me.m_DataRowCollection.RemoveAt(CInt(index))
+        Me.m_DataRowCollection.RemoveAt(index)
 
     End Sub
 

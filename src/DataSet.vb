@@ -44,7 +44,7 @@ Public Class DataSet
             Return Me.m_DataSet.DataSetName()
         End Get
         Set(ByVal value As String)
-            Me.m_DataSet.DataSetName = CType(value, String)
+            Me.m_DataSet.DataSetName = value
         End Set
     End Property
 
@@ -55,7 +55,7 @@ Public Class DataSet
 
     <ComponentModel.Description("")> _
     Function ReadXml(ByVal filename As String, Optional ByVal mode As XmlReadMode = XmlReadMode.Auto) As XmlReadMode
-        Return Me.m_DataSet.ReadXml(CType(filename, String), CType(mode, XmlReadMode))
+        Return Me.m_DataSet.ReadXml(filename, mode)
     End Function
 
     <ComponentModel.Description("Gets the collection of tables contained in the DataSet.")> _
@@ -75,6 +75,6 @@ Public Class DataSet
 
     <ComponentModel.Description("Writes the current data, and optionally the schema, for the DataSet to the specified file.")> _
     Sub WriteXml(ByVal filename As String, Optional ByVal mode As XmlWriteMode = XmlWriteMode.IgnoreSchema)
-        Me.m_DataSet.WriteXml(CType(filename, String), CType(mode, XmlWriteMode))
+        Me.m_DataSet.WriteXml(filename, mode)
     End Sub
 End Class

@@ -165,7 +165,7 @@ Public Class DataTable
         End Get
 
         Set(ByVal newVal As String)
-            Me.m_DataTable.TableName = CType(newVal, String)
+            Me.m_DataTable.TableName = newVal
 
         End Set
     End Property

@@ -49,7 +49,7 @@ Public Class Icon
         Dim bytes As Byte() = Global.System.Convert.FromBase64String(s)
         Dim drawingIcon As Global.System.Drawing.Icon
         Dim memoryStream As Global.System.IO.MemoryStream = New Global.System.IO.MemoryStream(bytes)
-        drawingIcon = New Global.System.Drawing.Icon(CType(memoryStream, Global.System.IO.Stream))
+        drawingIcon = New Global.System.Drawing.Icon(memoryStream)
         Return New Icon(drawingIcon)
     End Function
 

@@ -392,7 +392,7 @@ End Class ' DockPaddingEdges
   Function GetBytes(ByVal sText As String) As Object()
      Dim Arr() As Byte = Me.oEncoding.GetBytes(sText)
      Dim I As Integer
-     Dim OArr(CInt(Arr.Length - 1)) As Object
+     Dim OArr(Arr.Length - 1) As Object
      For I = 0 To Arr.Length - 1
        OArr(I) = Arr(I)
      Next
@@ -404,7 +404,7 @@ End Class ' DockPaddingEdges
   ''' </summary>
   Function GetString(ByVal ByteArr() As Object) As String
     Dim I As Integer
-    Dim Arr(CInt(ByteArr.Length - 1)) As Byte
+    Dim Arr(ByteArr.Length - 1) As Byte
     For I = 0 To ByteArr.Length - 1
       Arr(I) = CType(ByteArr(I), Byte)
     Next
@@ -421,12 +421,12 @@ End Class ' DockPaddingEdges
   ''' </summary>
   Function Convert(ByVal SrcEnc As Encoding, ByVal DstEnc As Encoding, ByVal ByteArr() As Object) As Object()
     Dim I As Integer
-    Dim Arr(CInt(ByteArr.Length - 1)) As Byte
+    Dim Arr(ByteArr.Length - 1) As Byte
     For I = 0 To ByteArr.Length - 1
       Arr(I) = CType(ByteArr(I), Byte)
     Next
     Dim RArr() As Byte = Global.System.Text.Encoding.Convert(SrcEnc.oEncoding, DstEnc.oEncoding, Arr)
-    Dim OArr(CInt(RArr.Length - 1)) As Object
+    Dim OArr(RArr.Length - 1) As Object
     For I = 0 To RArr.Length - 1
       OArr(I) = RArr(I)
     Next
@@ -660,9 +660,9 @@ End Class ' File
     ' offSet=2, Count=4 and 3 bytes left in the file, N=3, Arr has 6 slots, the result has 5 and
     ' bytes sit at 2 to 4. With offSet=0 at end of file, N=0 and Dim OutArr(-1) gives an empty
     ' array.
-    Dim Arr(CInt(Count + offSet - 1)) As Byte
+    Dim Arr(Count + offSet - 1) As Byte
     Dim N As Integer = thisStream.Read(Arr, offSet, Count)
-    Dim OutArr(CInt(N + offSet - 1)) As Object
+    Dim OutArr(N + offSet - 1) As Object
     Dim I As Integer
   
     For I = offSet To N + offSet - 1
@@ -676,7 +676,7 @@ End Class ' File
     ' to the script's array, not the file. With offSet=1 and Count=2, WriteArr(1) and WriteArr(2)
     ' are written. CByte throws OverflowException for values outside 0 to 255, and nothing is
     ' written if any item fails.
-    Dim Arr(CInt(Count - 1)) As Byte
+    Dim Arr(Count - 1) As Byte
     Dim I As Integer
     For I = 0 To Count - 1
       Arr(I) = CByte(WriteArr(I + offSet))

@@ -21,18 +21,17 @@ Public Class Rectangle
     Public Sub New(Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0, Optional ByVal width As Integer = 0, _
                    Optional ByVal height As Integer = 0)
         MyBase.New()
-        Dim Rectangle = New Global.System.Drawing.Rectangle
-        Rectangle.X = x
-        Rectangle.Y = y
-        Rectangle.Width = width
-        Rectangle.Height = height
-        ' Boxed to fit Attach's Object parameter; Attach unboxes it again.
-        Me.Attach(CType(Rectangle, Object))
+        Dim rect = New Global.System.Drawing.Rectangle
+        rect.X = x
+        rect.Y = y
+        rect.Width = width
+        rect.Height = height
+        Me.Attach(rect)
     End Sub
 
     Public Sub New(ByVal rect As Global.System.Drawing.Rectangle)
         MyBase.New()
-        Me.Attach(CType(rect, Object))
+        Me.Attach(rect)
     End Sub
 
     ''' <summary>
@@ -59,8 +58,7 @@ Public Class Rectangle
 
     <Description("Creates a Rectangle structure from the specified Size.")> _
     Function FromSize(ByVal Size As Size) As Rectangle
-        Dim Rectangle = New Global.System.Drawing.Rectangle(0, 0, Size.Width, Size.Height)
-        Return New Rectangle(CType(Rectangle, Global.System.Drawing.Rectangle))
+        Return New Rectangle(New Global.System.Drawing.Rectangle(0, 0, Size.Width, Size.Height))
     End Function
 
     <Description("Gets or sets the height of this Rectangle structure.")> _

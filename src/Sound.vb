@@ -58,7 +58,7 @@ Public Class Sound
     Sub PlayResource(ByVal resource As String)
         Dim resource_ As Global.System.IO.Stream
         Dim byte_lanes As Byte()
-        Dim assemblyname As String = Global.System.Reflection.Assembly.GetExecutingAssembly().GetName.Name.ToString()
+        Dim assemblyname As String = Global.System.Reflection.Assembly.GetExecutingAssembly().GetName.Name
 
         ' The name is the assembly name plus the resource. For example, assembly Lib with resource
         ' ding.wav looks up Lib.ding.wav.

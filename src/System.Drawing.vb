@@ -59,7 +59,7 @@ Public Class Bitmap
         Base64String = Convert.FromBase64String(s)
         ' The stream is left open because GDI+ reads from it for as long as the bitmap lives.
         Dim ImageStream As New Global.System.IO.MemoryStream(Base64String)
-        BitmapData = New Global.System.Drawing.Bitmap(CType(ImageStream,Global.System.IO.Stream))
+        BitmapData = New Global.System.Drawing.Bitmap(ImageStream)
 		Return new Bitmap(BitmapData)
 	End Function
 

@@ -65,14 +65,14 @@ Public Class [Application]
 			' Requires the executing assembly to carry an AssemblyTitleAttribute; with none, the
 			' array is empty and indexing it throws.
 			strAppTitle=CType(attributes(0),[Reflection].AssemblyTitleAttribute)
-			Return strAppTitle.Title.ToString()
+			Return strAppTitle.Title
 		End Get
 	End Property
 	
 	ReadOnly Property ProductVersion() As String
 		<Description("Gets a Version object that identifies this application.")> _
 		Get
-			Return New Version([Reflection].Assembly.GetExecutingAssembly().GetName().Version).ToString()
+			Return [Reflection].Assembly.GetExecutingAssembly().GetName().Version.ToString()
 		End Get
 	End Property	
 	

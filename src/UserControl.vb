@@ -40,7 +40,7 @@ Public Class UserControl : Inherits ContainerControl
     Set(value As String)
       m_UserControl.Text = value
       ' Invalidate makes the control repaint with the new value.
-      CType(m_UserControl, Forms.UserControl).Invalidate()
+      m_UserControl.Invalidate()
       System.OnExit(Nothing)
     End Set
   End Property
@@ -52,7 +52,7 @@ Public Class UserControl : Inherits ContainerControl
     End Get
     Set(value As Object)
       m_Value = value
-      CType(m_UserControl, Forms.UserControl).Invalidate()
+      m_UserControl.Invalidate()
       System.OnExit(Nothing)
     End Set
   End Property
