@@ -12,8 +12,7 @@ Public Class ColumnHeader
     Implements Global.IConnect
 
     Public Sub New()
-        dim a as New Global.System.Windows.Forms.ColumnHeader
-        Attach(a)
+        Attach(New Global.System.Windows.Forms.ColumnHeader)
     End Sub
     
     Public Sub New(ByVal ColumnHeader As Global.System.Windows.Forms.ColumnHeader)

@@ -168,7 +168,6 @@ Public Class Control
 
     <ComponentModel.Description("Centers the control inside its container.")> _
     Public Overridable Sub Center()
-        Dim pt As Global.System.Drawing.Point = m_Control.Location
         Dim container As Global.System.Windows.Forms.Control = m_Control.Parent
         ' Plain "/" produces a Double, which is rounded to even on conversion to Integer. Example:
         ' a client width of 301 and a control width of 100 gives 100.5, which rounds to 100, while
@@ -284,8 +283,7 @@ Public Class Control
         <ComponentModel.Description("Gets the collection of controls contained within the control.")> _
         Get
             ' Each read returns a new collection wrapper over the same native Controls collection.
-            Dim ctrls As New Kixforms.ControlCollection(m_Control.Controls)
-            Return (ctrls)
+            Return (New Kixforms.ControlCollection(m_Control.Controls))
         End Get
     End Property
 
@@ -406,7 +404,7 @@ Public Class Control
         Dim f As Kixforms.FormEx = m_Control.FindForm
         If (Not f Is Nothing) Then
             If f.GetType Is GetType(Kixforms.FormEx) Then
-                Return (CType(m_Control.FindForm, Kixforms.FormEx).Detach)
+                Return (f.Detach)
             End If
         End If
         Return (Nothing)

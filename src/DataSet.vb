@@ -23,8 +23,7 @@ Public Class DataSet
             Exit Sub
         End If
 
-        Dim _DataSet As New Global.System.Data.DataSet
-        Me.Attach(_DataSet)
+        Me.Attach(New Global.System.Data.DataSet)
     End Sub
 
     <Runtime.InteropServices.ComVisible(False)> _

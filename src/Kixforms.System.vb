@@ -605,12 +605,7 @@ End Class ' File
   ''' file.
   ''' </summary>
   Public Sub New(ByVal Path As String, ByVal FileOpenMode As FileMode, Optional FileAccessMode As FileAccess=FileAccess.ReadWrite, Optional FileShareMode As FileShare=FileShare.Read)
-    ' These assignments convert by numeric value, so the members of FileMode, FileAccess and
-    ' FileShare must carry the same numbers as the System.IO enums.
-    Dim FileOpenModeCasted As Global.System.IO.FileMode = FileOpenMode
-    Dim FileAccessModeCasted As Global.System.IO.FileAccess = FileAccessMode
-    Dim FileShareModeCasted As Global.System.IO.FileShare = FileShareMode
-    thisStream = New Global.System.IO.FileStream(Path, FileOpenModeCasted, FileAccessModeCasted, FileShareModeCasted)
+    thisStream = New Global.System.IO.FileStream(Path, FileOpenMode, FileAccessMode, FileShareMode)
     Me.Attach(thisStream)
   End Sub
     

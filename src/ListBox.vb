@@ -245,7 +245,6 @@ End Class
     Dim PropertyInfo As Global.System.Reflection.PropertyInfo
     Dim ItemText As String
 
-    Dim DisplayMemberPropertyInfo As Global.System.Reflection.PropertyInfo = Nothing
     Dim ItemType As Global.System.Type = Nothing
 
     '// Get ItemType of the item
@@ -272,9 +271,6 @@ End Class
       End Try
     End If
 
-    DisplayMemberPropertyInfo = Nothing
-    ItemText = ""
-
     '// Get ItemText as the list shows it, through DisplayMember (a bound DataRowView included)
     ItemText = Me.GetItemText(Me.Items(e.Index))
 
@@ -283,10 +279,9 @@ End Class
     ' A DisplayMember that names a property of the item's type replaces that text. A name the
     ' item type lacks leaves the GetItemText text.
     If Not PropertyInfo Is Nothing Then
-      Dim tmp As Object = PropertyInfo.GetValue(Me.Items(e.Index), Nothing)
       ' CType converts a value that is not a String. A value that cannot be converted throws out
       ' of the paint handler.
-      ItemText = CType(tmp, String)
+      ItemText = CType(PropertyInfo.GetValue(Me.Items(e.Index), Nothing), String)
     End If
 
     ' The text starts at the row's top-left corner, in the list box font.

@@ -19,8 +19,7 @@ Public Class Pen
 	''' The width defaults to 1. The color wrapper supplies the framework color through Detach.
 	''' </summary>
 	Sub New(ByVal color As Color, Optional ByVal width As Single = 1)
-		Dim Pen As New RTPen(color.Detach(), width)
-		Attach(Pen)
+		Attach(New RTPen(color.Detach(), width))
 	End Sub
 
 	Sub New(ByVal pen As RTPen)

@@ -278,7 +278,7 @@ Public Class RichTextBox
             Dim cFormat As New RichTextBox.CharFormat2()
             cFormat.dwMask = RichTextBox.CFM_BACKCOLOR
             cFormat.cbSize = Marshal.SizeOf(cFormat)
-            Call SendMessage(Me.m_RichTextBox.Handle, RichTextBox.EM_GETCHARFORMAT, RichTextBox.SCF_SELECTION, cFormat)
+            Call SendMessage(hWnd, RichTextBox.EM_GETCHARFORMAT, RichTextBox.SCF_SELECTION, cFormat)
             ' The control stores colours as BGR values; pure red is &H0000FF, which is 255.
             Return New Color(Global.System.Drawing.ColorTranslator.FromOle(cFormat.crBackColor))
         End Get
@@ -289,7 +289,7 @@ Public Class RichTextBox
             cFormat.crBackColor = Global.System.Drawing.ColorTranslator.ToOle(value.Detach)
             cFormat.dwMask = RichTextBox.CFM_BACKCOLOR
             cFormat.cbSize = Marshal.SizeOf(cFormat)
-            Call SendMessage(Me.m_RichTextBox.Handle, RichTextBox.EM_SETCHARFORMAT, RichTextBox.SCF_SELECTION, cFormat)
+            Call SendMessage(hWnd, RichTextBox.EM_SETCHARFORMAT, RichTextBox.SCF_SELECTION, cFormat)
         End Set
     End Property
 

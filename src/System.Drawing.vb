@@ -66,8 +66,7 @@ Public Class Bitmap
     <Description("Creates a Bitmap object with the specified Size.")> _
     Function FromSize(ByVal Size As Size) As Bitmap
         ' A bitmap built from a width and height uses 32-bit ARGB pixels.
-        Dim s As New Global.System.Drawing.Bitmap(Size.Width, Size.Height)
-        Return new Bitmap(s)
+        Return new Bitmap(New Global.System.Drawing.Bitmap(Size.Width, Size.Height))
     End Function
 
     <Description("Makes the specified color transparent for this Bitmap object.")> _

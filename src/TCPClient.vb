@@ -16,9 +16,7 @@ Public Class TCPClient
         ' TypeOf, so both arguments are needed to connect during construction.
         If port And TypeOf HostName Is String Then
 
-            Dim tmpHostName As String = HostName
-
-            pTCPclient = New Global.System.Net.Sockets.TcpClient(tmpHostName, port)
+            pTCPclient = New Global.System.Net.Sockets.TcpClient(HostName, port)
 
         Else
 
@@ -66,9 +64,7 @@ Public Class TCPClient
 
         ' Each call makes a new wrapper, but all of them share the client's single underlying
         ' stream.
-        Dim NetStream As New NetworkStream(pTCPclient.GetStream)
-
-        Return NetStream
+        Return New NetworkStream(pTCPclient.GetStream)
 
     End Function
 

@@ -25,8 +25,7 @@ Public Class TextureBrush
     Sub New(ByVal bitmap As Kixforms.Image)
         ' The brush is built from the image's native object. Passing Nothing raises
         ' NullReferenceException from Detach.
-        Dim b As New Global.System.Drawing.TextureBrush(bitmap.Detach)
-        Attach(b)
+        Attach(New Global.System.Drawing.TextureBrush(bitmap.Detach))
     End Sub
 
     <ComVisible(False)> _

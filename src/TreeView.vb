@@ -319,8 +319,7 @@ Public Class TreeView : Inherits Control
    Public Property SelectedNode As TreeNode
      <Description("Gets or sets the tree node that is currently selected in the tree view control.")>
      Get
-       Dim node As Forms.TreeNode = m_TreeView.SelectedNode
-       Return New TreeNode(node)
+       Return New TreeNode(m_TreeView.SelectedNode)
      End Get
      Set(value As TreeNode)
        m_TreeView.SelectedNode = value.Detach()
@@ -390,10 +389,9 @@ Public Class TreeView : Inherits Control
    <ComVisible(False)>
    Public Sub OnAfterSelect(sender As Object, e As Forms.TreeViewEventArgs) Handles m_TreeView.AfterSelect
      If m_AfterSelect.Length Then
-       Dim n As Forms.TreeNode = e.Node
        Dim te As New TreeViewAfterSelectEventArgs
        te.Action = e.Action
-       te.Node = New TreeNode(n)
+       te.Node = New TreeNode(e.Node)
        te.Sender = Me
        te.EventString = m_AfterSelect
        System.MessageQueue.Add(te)
