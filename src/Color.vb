@@ -52,9 +52,9 @@ Public Class Color
 	Public Function Attach(color As Object) As Object
 		' A Nothing argument becomes the default structure, so the wrapper reads as empty instead
 		' of failing. A non-null value that is not a System.Drawing.Color throws
-		' InvalidCastException at CType. Every constructor comes through here, and this is the
-		' only assignment to m_Color.
-		m_Color = CType(If(color, Activator.CreateInstance(GetType(Global.System.Drawing.Color))), Global.System.Drawing.Color)
+		' InvalidCastException at CType. Every constructor that takes a color comes through here,
+		' and this is the only assignment to m_Color.
+		m_Color = CType(If(color, Global.System.Drawing.Color.Empty), Global.System.Drawing.Color)
 	End Function
 
 	''' <summary>

@@ -14,7 +14,7 @@ Imports System.ComponentModel
 
     Private m_Value As Object = Nothing
     Private m_Text As String = Nothing
-    Private m_ForeColor As Global.System.Drawing.Color = Global.System.Activator.CreateInstance(GetType(Global.System.Drawing.Color))
+    Private m_ForeColor As Global.System.Drawing.Color = Global.System.Drawing.Color.Empty
     
     ''' <summary>
     ''' Only arguments that are not Nothing are stored. So New ListItem(, 5) leaves the text unset,
@@ -24,7 +24,7 @@ Imports System.ComponentModel
         MyBase.New()
         m_Value = Nothing
         m_Text = Nothing
-        m_ForeColor = Global.System.Activator.CreateInstance(GetType(Global.System.Drawing.Color))
+        m_ForeColor = Global.System.Drawing.Color.Empty
         If Not text Is Nothing Then
             m_Text = text
         End If
