@@ -16,9 +16,9 @@ Public Class ComboBox
         ' Links the control and the wrapper both ways. ContainerControl.ActiveControl and
         ' ContextMenu.SourceControl cast the native control's Detach result to a Kixforms Control
         ' and need this back link.
-        Dim a As New ComboBoxEx
-        a.Attach(Me)
-        Attach(a)
+        Dim nativeComboBox As New ComboBoxEx
+        nativeComboBox.Attach(Me)
+        Attach(nativeComboBox)
     End Sub
 
     <ComVisible(False)> _
@@ -203,10 +203,10 @@ Public Class ComboBox
         If m_SelectedIndexChanged.Length <> 0 Then
             ' The event only queues the script code, with this wrapper as sender; the code is not
             ' run inside the Windows Forms event.
-            Dim ae As New Kixforms.EventArgs
-            ae.Sender = Me
-            ae.EventString = m_SelectedIndexChanged
-            System.MessageQueue.Add(ae)
+            Dim ea As New Kixforms.EventArgs
+            ea.Sender = Me
+            ea.EventString = m_SelectedIndexChanged
+            System.MessageQueue.Add(ea)
         End If
     End Sub
 

@@ -90,9 +90,9 @@ Public Class ListViewSubItem
     If text Is Nothing Then
       Attach(New Global.System.Windows.Forms.ListViewItem.ListViewSubItem)
     Else
-      Dim temp As New Global.System.Windows.Forms.ListViewItem.ListViewSubItem
-      temp.Text = text
-      Attach(temp)
+      Dim subItem As New Global.System.Windows.Forms.ListViewItem.ListViewSubItem
+      subItem.Text = text
+      Attach(subItem)
     End If
 
   End Sub

@@ -58,13 +58,13 @@ Public Class Dns
     <DescriptionAttribute("Resolves a DNS host name or IP address to an IPHostEntry instance.")> _
     Public Function Resolve(ByVal host As String) As IpHostEntry
 
-        Dim tmpIPaddress As New IpHostEntry
+        Dim tmpHostEntry As New IpHostEntry
 
         ' Resolve accepts either a dotted address or a host name, so scripts can pass whatever
         ' text they have.
-        tmpIPaddress.systemIpHostEntry = Global.System.Net.Dns.Resolve(host)
+        tmpHostEntry.systemIpHostEntry = Global.System.Net.Dns.Resolve(host)
 
-        Return tmpIPaddress
+        Return tmpHostEntry
 
     End Function
 

@@ -428,8 +428,8 @@ Public Class Form
     Set(ByVal Value As Object)
       ' Value must be a wrapper whose Detach returns a Windows Forms Control. Reading Handle
       ' creates the native window if it does not exist yet.
-      Dim ownerControl As Global.System.Windows.Forms.Control = DirectCast(Value, Control).Detach()
-      SetParent(m_Form.Handle, ownerControl.Handle)
+      Dim parentControl As Global.System.Windows.Forms.Control = DirectCast(Value, Control).Detach()
+      SetParent(m_Form.Handle, parentControl.Handle)
       OnExit()
     End Set
   End Property

@@ -381,8 +381,8 @@ End Class ' DockPaddingEdges
   Public Sub New()
   End Sub
 
-  Private Sub New(ByVal i As Global.System.Text.Encoding)
-    Me.oEncoding = i
+  Private Sub New(ByVal encoding As Global.System.Text.Encoding)
+    Me.oEncoding = encoding
   End Sub
 
   ''' <summary>

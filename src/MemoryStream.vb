@@ -88,11 +88,11 @@ Public Class MemoryStream
     ' The new array has the same bounds as the script array: elements 0 to 2 give 3 bytes. An
     ' empty array with UBound -1 gives a zero-length stream.
     Dim bytearray(UBound(array)) As Byte
-    Dim count As Integer
-    For count = 0 To UBound(array)
+    Dim index As Integer
+    For index = 0 To UBound(array)
       ' Each element must convert to 0 to 255, or OverflowException is thrown. Fractions round to
       ' even, so 2.5 becomes 2.
-      bytearray(count) = CType(array(count), Byte)
+      bytearray(index) = CType(array(index), Byte)
     Next
     ' The result is a new stream over a fixed-size buffer, and this instance is left unchanged.
     ' Writing past the end of that stream throws NotSupportedException.

@@ -123,10 +123,10 @@ Public Class PropertyGrid
     <ComVisible(False)>Public Sub OnPropertyValueChanged(ByVal sender As Object, ByVal e As Global.System.Windows.Forms.PropertyValueChangedEventArgs) Handles m_PropertyGrid.PropertyValueChanged
         If m_PropertyValueChanged.Length Then
             m_PropertyValueChangedEventArgs.OldValue = e.OldValue
-            Dim miEventArgs As New EventArgs()
-            miEventArgs.EventString = m_PropertyValueChanged
-            miEventArgs.Sender = Me
-            System.MessageQueue.Add(miEventArgs)
+            Dim ea As New EventArgs()
+            ea.EventString = m_PropertyValueChanged
+            ea.Sender = Me
+            System.MessageQueue.Add(ea)
         End If
     End Sub
 

@@ -112,10 +112,10 @@ Public Class RadioButton
     ''' </summary>
     <ComVisible(False)>Public Sub OnCheckChanged(ByVal sender As Object, ByVal e As Global.System.EventArgs) Handles m_RadioButton.CheckedChanged
         If m_CheckChanged.Length > 0 Then
-            Dim miEventArgs As New EventArgs()
-            miEventArgs.Sender = Me
-            miEventArgs.EventString = m_CheckChanged
-            System.MessageQueue.Add(miEventArgs)
+            Dim ea As New EventArgs()
+            ea.Sender = Me
+            ea.EventString = m_CheckChanged
+            System.MessageQueue.Add(ea)
         End If
     End Sub
 

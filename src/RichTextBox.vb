@@ -365,11 +365,11 @@ Public Class RichTextBox
     ''' </summary>
     <ComVisible(False)>Public Sub OnLinkClicked(ByVal sender As Object, ByVal e As Global.System.Windows.Forms.LinkClickedEventArgs) Handles m_RichTextBox.LinkClicked
         If m_LinkClicked.Length Then
-            Dim miArgs As New LinkClickedEventArgs()
-            miArgs.LinkText = e.LinkText
-            miArgs.Sender = Me
-            miArgs.EventString = m_LinkClicked
-            System.MessageQueue.Add(miArgs)
+            Dim ea As New LinkClickedEventArgs()
+            ea.LinkText = e.LinkText
+            ea.Sender = Me
+            ea.EventString = m_LinkClicked
+            System.MessageQueue.Add(ea)
         End If
     End Sub
 
@@ -378,10 +378,10 @@ Public Class RichTextBox
     ''' </summary>
     <ComVisible(False)>Public Sub OnSelectionChanged(ByVal sender As Object, ByVal e As Global.System.EventArgs) Handles m_RichTextBox.SelectionChanged
         If m_SelectionChanged.Length Then
-            Dim miEventArgs As New EventArgs()
-            miEventArgs.Sender = Me
-            miEventArgs.EventString = m_SelectionChanged
-            System.MessageQueue.Add(miEventArgs)
+            Dim ea As New EventArgs()
+            ea.Sender = Me
+            ea.EventString = m_SelectionChanged
+            System.MessageQueue.Add(ea)
         End If
     End Sub
 

@@ -56,24 +56,24 @@ Public Class Sound
     End Sub
 
     Sub PlayResource(ByVal resource As String)
-        Dim resource_ As Global.System.IO.Stream
-        Dim byte_lanes As Byte()
+        Dim resourceStream As Global.System.IO.Stream
+        Dim soundBytes As Byte()
         Dim assemblyname As String = Global.System.Reflection.Assembly.GetExecutingAssembly().GetName.Name
 
         ' The name is the assembly name plus the resource. For example, assembly Lib with resource
         ' ding.wav looks up Lib.ding.wav.
-        resource_ = Global.System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(assemblyname + "." + resource)
+        resourceStream = Global.System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream(assemblyname + "." + resource)
         ' An unknown resource returns without any sound.
-        If resource_ Is Nothing Then Exit Sub
+        If resourceStream Is Nothing Then Exit Sub
 
-        ReDim byte_lanes(resource_.Length)
-        resource_.Read(byte_lanes, 0, resource_.Length)
-        resource_.Close()
+        ReDim soundBytes(resourceStream.Length)
+        resourceStream.Read(soundBytes, 0, resourceStream.Length)
+        resourceStream.Close()
         ' Playing goes on after the call returns, so the bytes stay pinned until the next sound
         ' from memory replaces this one.
         Dim previous As GCHandle = m_Playing
-        m_Playing = GCHandle.Alloc(byte_lanes, GCHandleType.Pinned)
-        PlaySound(byte_lanes, 0, SND_MEMORY Or SND_ASYNC)
+        m_Playing = GCHandle.Alloc(soundBytes, GCHandleType.Pinned)
+        PlaySound(soundBytes, 0, SND_MEMORY Or SND_ASYNC)
         If previous.IsAllocated Then previous.Free()
     End Sub
 

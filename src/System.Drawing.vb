@@ -54,13 +54,13 @@ Public Class Bitmap
 
     <Description("Converts the specified String representation of a bitmap consisting of base 64 digits to an equivalent bitmap.")> _
     Function FromBase64String(ByVal s As String) As Bitmap
-        Dim BitmapData As Global.System.Drawing.Bitmap
-        Dim Base64String As Byte()
-        Base64String = Convert.FromBase64String(s)
+        Dim drawingBitmap As Global.System.Drawing.Bitmap
+        Dim bytes As Byte()
+        bytes = Convert.FromBase64String(s)
         ' The stream is left open because GDI+ reads from it for as long as the bitmap lives.
-        Dim ImageStream As New Global.System.IO.MemoryStream(Base64String)
-        BitmapData = New Global.System.Drawing.Bitmap(ImageStream)
-		Return new Bitmap(BitmapData)
+        Dim ImageStream As New Global.System.IO.MemoryStream(bytes)
+        drawingBitmap = New Global.System.Drawing.Bitmap(ImageStream)
+		Return new Bitmap(drawingBitmap)
 	End Function
 
     <Description("Creates a Bitmap object with the specified Size.")> _

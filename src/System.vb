@@ -58,14 +58,14 @@ Public Class [Application]
 	Public ReadOnly Property ProductName() As String
 		<Description("Gets the product name associated with this application.")> _
 		Get
-            Dim strAppTitle As [Reflection].AssemblyTitleAttribute
+            Dim titleAttribute As [Reflection].AssemblyTitleAttribute
             Dim attributes As Object()
 			Dim assembly As [Reflection].Assembly =[Reflection].Assembly.GetExecutingAssembly()
 			attributes =assembly.GetCustomAttributes(GetType([Reflection].AssemblyTitleAttribute),False)
 			' Requires the executing assembly to carry an AssemblyTitleAttribute; with none, the
 			' array is empty and indexing it throws.
-			strAppTitle=CType(attributes(0),[Reflection].AssemblyTitleAttribute)
-			Return strAppTitle.Title
+			titleAttribute=CType(attributes(0),[Reflection].AssemblyTitleAttribute)
+			Return titleAttribute.Title
 		End Get
 	End Property
 	

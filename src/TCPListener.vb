@@ -28,12 +28,12 @@ Public Class TCPListener
     <DescriptionAttribute("Accepts a pending connection request.")> _
     Public Function AcceptTCPclient() As TCPClient
 
-        Dim pTCPclient As New TCPClient
+        Dim client As New TCPClient
         ' AcceptTcpClient blocks until a client connects. Check Pending first to keep a script
         ' responsive.
-        pTCPclient.pTCPclient = pListener.AcceptTcpClient
+        client.pTCPclient = pListener.AcceptTcpClient
 
-        Return pTCPclient
+        Return client
     End Function
 
     ''' <summary>

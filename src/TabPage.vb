@@ -27,13 +27,13 @@ Public Class TabPage
     Public Sub New(Optional ByVal text As String = Nothing)
         MyBase.New()
 
-        Dim p As TabPageEx
-        p = New TabPageEx
-        If Not text Is Nothing Then p.Text = text
+        Dim page As TabPageEx
+        page = New TabPageEx
+        If Not text Is Nothing Then page.Text = text
         ' The back-reference is set before the wrapper stores the page, so Detach on the
         ' native page already returns this wrapper.
-        p.Attach(Me)
-        Attach(p)
+        page.Attach(Me)
+        Attach(page)
 
     End Sub
 

@@ -120,10 +120,10 @@ Public Class ToolBarButton
     Private m_ToolBarButton As Global.System.Windows.Forms.ToolBarButton
 
     Public Sub New(Optional ByVal text As String = Nothing)
-        Dim ToolBarButton As New Global.System.Windows.Forms.ToolBarButton()
+        Dim button As New Global.System.Windows.Forms.ToolBarButton()
         ' With Nothing the Forms default text is kept.
-        If text IsNot Nothing Then ToolBarButton.Text = text
-        Attach(ToolBarButton)
+        If text IsNot Nothing Then button.Text = text
+        Attach(button)
     End Sub
 
     Public Sub New(ByVal ToolBarButton As Global.System.Windows.Forms.ToolBarButton)
@@ -536,10 +536,10 @@ Public Class TreeNode
         <Description("Gets the parent tree view that the tree node is assigned to.")> _
         Get
             ' The assignment converts implicitly, so this throws if the node belongs to a tree
-            ' view of another type. For a node not yet in any tree, tvx is Nothing and the Detach
-            ' call throws.
-            Dim tvx As TreeViewEx = m_TreeNode.TreeView
-            Return DirectCast(tvx.Detach, TreeView)
+            ' view of another type. For a node not yet in any tree, nativeTreeView is Nothing and
+            ' the Detach call throws.
+            Dim nativeTreeView As TreeViewEx = m_TreeNode.TreeView
+            Return DirectCast(nativeTreeView.Detach, TreeView)
         End Get
     End Property
 End Class  ' TreeNode 

@@ -13,12 +13,12 @@ Public Class TreeViewBeforeExpandEventArgs : Inherits TreeViewCancelEventArgs
       If Cancel Then
         Return True
       End If
-      Dim t As TreeViewEx = .Detach()
+      Dim nativeTreeView As TreeViewEx = .Detach()
       ' The handler is removed so Expand does not raise BeforeExpand and queue another callback.
       ' It is restored right after.
-      RemoveHandler t.BeforeExpand, AddressOf .OnBeforeExpand
+      RemoveHandler nativeTreeView.BeforeExpand, AddressOf .OnBeforeExpand
       Node.Expand()
-      AddHandler t.BeforeExpand, AddressOf .OnBeforeExpand
+      AddHandler nativeTreeView.BeforeExpand, AddressOf .OnBeforeExpand
     End With
 
     Return True

@@ -13,12 +13,12 @@ Public Class TreeViewBeforeSelectEventArgs : Inherits TreeViewCancelEventArgs
       If Cancel Then
         Return True
       End If
-      Dim t As TreeViewEx = .Detach()
+      Dim nativeTreeView As TreeViewEx = .Detach()
       ' The handler is removed so setting SelectedNode does not raise BeforeSelect, which would
       ' cancel it and queue the callback again.
-      RemoveHandler t.BeforeSelect, AddressOf .OnBeforeSelect
+      RemoveHandler nativeTreeView.BeforeSelect, AddressOf .OnBeforeSelect
       .SelectedNode = Node
-      AddHandler t.BeforeSelect, AddressOf .OnBeforeSelect
+      AddHandler nativeTreeView.BeforeSelect, AddressOf .OnBeforeSelect
     End With
 
     Return True
