@@ -44,11 +44,10 @@ Public Class Form
     Me.Attach(New FormEx())
   End Sub
 
-#Region " Connect/Disconnect helper methods which raise collection events. "
+#Region " Attach/Detach "
 
   <Global.System.Runtime.InteropServices.ComVisibleAttribute(False)> _
   Public Function Attach(ByVal FormEx As Object)
-    '*** connect to parent control ***'
     Me.m_Form = DirectCast(FormEx, FormEx)
     ' Links the native form back to this wrapper before the base attach. IConnect.Detach on the
     ' native form then resolves to this wrapper, which ActiveForm, MdiParent and Owner rely on.
@@ -629,7 +628,7 @@ Public Class FormEx
   Implements [Global].IConnect
   Private m_Object As Object = Nothing
 
-#Region " Connect/Disconnect helper methods which raise collection events. "
+#Region " Attach/Detach "
   Public Function Attach(ByVal value As Object) As Object Implements [Global].IConnect.Attach
     m_Object = value
   End Function

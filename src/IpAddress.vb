@@ -9,8 +9,8 @@ Imports System.Runtime.InteropServices
 <ProgId("")> _
 Public Class IpAddress
     ''' <summary>
-    ''' Every member reads this field. Only Parse in this assembly fills it, so a bare New IpAddress
-    ''' has no address until Parse is used.
+    ''' Every member reads this field. Parse and IpHostEntry.AddressList fill it, so a bare New
+    ''' IpAddress has no address until Parse is used.
     ''' </summary>
     Friend systemIPaddress As Global.System.Net.IPAddress
 

@@ -214,8 +214,8 @@ End Class ' DataTableCollection
   End Property ' Table Get
 
   ''' <summary>
-  ''' Same single-enumeration rule as DataTableCollection. The view's enumerator keeps m_Enumerator
-  ''' until the next GetEnumerator call.
+  ''' As in DataTableCollection, each GetEnumerator call returns a copy with its own state, so a
+  ''' loop still running keeps its place.
   ''' </summary>
   <Description("Gets an enumerator for this DataView.")> Public Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
     Me.m_Enumerator = Me.m_DataView.GetEnumerator
@@ -545,7 +545,7 @@ End Class ' Environment
       m_EventString = value
     End Set
     
-  End Property ' EventArgs
+  End Property ' EventString
   
   ''' <summary>
   ''' Both hooks return True here. Derived event classes override them, and they are hidden from

@@ -274,7 +274,7 @@ End Class
     '// Get ItemText as the list shows it, through DisplayMember (a bound DataRowView included)
     ItemText = Me.GetItemText(Me.Items(e.Index))
 
-    '// If DisplayMemeber property, get reference ad ItemText value
+    '// If DisplayMember names a property of the item, read ItemText from it
     PropertyInfo = ItemType.GetProperty(Me.DisplayMember)
     ' A DisplayMember that names a property of the item's type replaces that text. A name the
     ' item type lacks leaves the GetItemText text.

@@ -36,8 +36,8 @@ Public Class RichTextBox
     Private m_LinkClicked As String = ""
     Private m_SelectionChanged As String = ""
     ''' <summary>
-    ''' Stays Nothing unless a script sets it. OnLinkClicked does not fill it; the link text
-    ''' travels in the queued args instead.
+    ''' Set by LinkClickedEventArgs.PreProcess when DoEvents hands out the queued click.
+    ''' OnLinkClicked does not fill it; the link text travels in the queued args.
     ''' </summary>
     Private m_LinkClickedEventArgs As LinkClickedEventArgs = Nothing
 

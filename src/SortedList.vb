@@ -69,7 +69,7 @@ Public Class SortedList
     End Sub
 
     Overridable Function GetEnumerator() As Global.System.Collections.IEnumerator Implements Global.System.Collections.IEnumerable.GetEnumerator
-        ' Each call hands out a copy of the list holding a new enumerator, so enumerations can
+        ' Each call hands out a copy of this wrapper holding a new enumerator, so enumerations can
         ' run side by side.
         m_Enumerator = m_SortedList.GetEnumerator
         Return MemberwiseClone()

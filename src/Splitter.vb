@@ -20,7 +20,7 @@ Public Class Splitter
     <ComVisible(False)> _
     Overloads Function Attach(ByVal Splitter As Object) As Object
         MyBase.Attach(Splitter)
-        ' Splitter must be a SplitterEx. The late-bound assignment throws InvalidCastException for
+        ' Splitter must be a SplitterEx. The implicit conversion throws InvalidCastException for
         ' any other type.
         m_Splitter = Splitter
         ' This back-reference lets code that holds only the Windows Forms control reach this

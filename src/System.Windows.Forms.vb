@@ -64,7 +64,7 @@ Public Class ButtonEx
 	Sub New()
 	End Sub
 	''' <summary>
-	''' Stores whatever is passed; Button and CheckBox pass themselves.
+	''' Stores whatever is passed; Button passes itself.
 	''' </summary>
 	Public Function Attach(ByVal value As Object) As Object Implements [Global].IConnect.Attach
 		m_Object=value

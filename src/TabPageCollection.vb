@@ -4,7 +4,7 @@ Imports System.ComponentModel '' Used for Description function
 Imports System.Windows.Forms
 
 
-' A collection that stores Kixforms.TabPage objects.
+' Wraps a tab control's page collection and hands out Kixforms.TabPage objects.
 <ProgId(""), _
 Description("Contains a collection of TabPage objects."), _
 ClassInterface(ClassInterfaceType.AutoDual), _
@@ -35,8 +35,6 @@ Public Class TabPageCollection
         MyBase.Attach(m_TabPageCollection)
     End Sub
 
-    '' Method that adds an object to the internal collection, which is 
-    '' accessed through the collection's default list (InnerList).
     <DescriptionAttribute("Adds a tab page to the collection.")> _
     Public Function Add(ByVal page As TabPage) As TabPage
         ' The native page is added, not the wrapper. The wrapper stays reachable through the
