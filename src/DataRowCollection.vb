@@ -103,12 +103,9 @@ Public Class DataRowCollection
         End Get
     End Property
 
-    ''' <summary>
-    ''' Nothing converts to False, so the collection reports as not synchronized.
-    ''' </summary>
     Public ReadOnly Property IsSynchronized() As Boolean Implements ICollection.IsSynchronized
         Get
-            Return Nothing
+            Return False
 
         End Get
     End Property

@@ -62,7 +62,6 @@ Public Class DataTable
     <ComponentModel.Description("")> _
     Default Public ReadOnly Property Column(ByVal index As Object) As DataColumn
         Get
-            Dim _DataColumn As DataColumn
             Dim _DataColumnInternal As Global.System.Data.DataColumn = Nothing
             If IsNumeric(index) AndAlso Not TypeOf index Is String Then
                 _DataColumnInternal = Me.m_DataTable.Columns.Item(CInt(index))
@@ -76,7 +75,7 @@ Public Class DataTable
 
             End If
 
-            Return _DataColumn
+            Return Nothing
 
         End Get
     End Property

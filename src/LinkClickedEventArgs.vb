@@ -17,7 +17,6 @@ Imports System.Runtime.InteropServices
   Public Overloads Overrides Function PreProcess() As Boolean
     ' Stores this instance on the sender. Sender must be a RichTextBox wrapper or the cast throws.
     CType(Sender, RichTextBox).LinkClickedEventArgs = Me
-    ' Returning Nothing from a Boolean function yields False.
-    Return Nothing
+    Return False
   End Function
 End Class
