@@ -178,15 +178,12 @@ Public Class DataGrid
         Set(ByVal value As Object)
             ' Wrappers such as DataSet and DataTable implement IConnect, so their ADO.NET object is
             ' bound rather than the wrapper, and an error the grid raises while binding it reaches
-            ' the caller. Any other value, or Nothing, makes the cast or the Detach call throw and
-            ' is then bound as given.
-            Try
+            ' the caller. Any other value, or Nothing, is bound as given.
+            If TypeOf value Is IConnect Then
                 Me.m_DataGrid.DataSource = CType(value, IConnect).Detach()
-
-            Catch e As Exception When Not TypeOf value Is IConnect
+            Else
                 Me.m_DataGrid.DataSource = value
-
-            End Try
+            End If
             System.OnExit(Nothing)
         End Set
     End Property

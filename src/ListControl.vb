@@ -27,16 +27,15 @@ Imports System.Runtime.InteropServices
       Return If(ParseDataSource(m_ListControl.DataSource), m_ListControl.DataSource)
     End Get
     Set(ByVal Value As Object)
-      ' If the assignment in the Catch below also throws, the control is left with no data source.
+      ' If binding the new value throws, the control is left with no data source.
       m_ListControl.DataSource = Nothing
-      Try
-        ' Wrappers are unwrapped to the object they hold, and an error in binding that object
-        ' reaches the caller. Any other value, including Nothing, fails the cast and is bound as
-        ' given.
+      ' Wrappers are unwrapped to the object they hold, and an error in binding that object
+      ' reaches the caller. Any other value, including Nothing, is bound as given.
+      If TypeOf Value Is IConnect Then
         m_ListControl.DataSource = CType(Value, IConnect).Detach
-      Catch When Not TypeOf Value Is IConnect
+      Else
         m_ListControl.DataSource = Value
-      End Try
+      End If
       OnExit(Nothing)
     End Set
   End Property
