@@ -483,7 +483,8 @@ Public Class TreeNode
         <Description("Gets the next visible tree node.")> _
          Get
             ' At the last visible node the Forms value is Nothing, and so is the result.
-            Return If(m_TreeNode.NextVisibleNode Is Nothing, Nothing, New TreeNode(m_TreeNode.NextVisibleNode))
+            Dim node As Global.System.Windows.Forms.TreeNode = m_TreeNode.NextVisibleNode
+            Return If(node Is Nothing, Nothing, New TreeNode(node))
         End Get
     End Property
 
@@ -492,7 +493,8 @@ Public Class TreeNode
         <Description("Gets the previous visible tree node.")> _
         Get
             ' At the first visible node this likewise gives Nothing.
-            Return If(m_TreeNode.PrevVisibleNode Is Nothing, Nothing, New TreeNode(m_TreeNode.PrevVisibleNode))
+            Dim node As Global.System.Windows.Forms.TreeNode = m_TreeNode.PrevVisibleNode
+            Return If(node Is Nothing, Nothing, New TreeNode(node))
         End Get
     End Property
 
