@@ -1,7 +1,6 @@
 /*
  * Stands in for the Windows DLL user32.dll, which Mono does not have. Kixforms.dll.config sends
- * only the library's GetKeyState and SetParent calls here; Mono keeps answering the other user32
- * calls itself.
+ * the library's GetKeyState, SetParent and SendMessageA calls here.
  */
 #include <errno.h>
 #include <stddef.h>
@@ -23,4 +22,21 @@ void *SetParent(void *hWndChild, void *hWndNewParent)
     (void)hWndNewParent;
     errno = ENOSYS;
     return NULL;
+}
+
+#define WM_SETREDRAW 0x000B
+
+/* The library declares wParam and lParam as 32-bit numbers. Mono draws its own X11 windows, so
+   WM_SETREDRAW cannot hold their drawing: it gives 0, as Windows does once the message is handled,
+   and the caller's Invalidate repaints. Any other message this stand-in cannot carry out: it
+   changes nothing and says so, 0 with errno ENOSYS. */
+int SendMessageA(void *hWnd, unsigned int Msg, int wParam, int lParam)
+{
+    (void)hWnd;
+    (void)wParam;
+    (void)lParam;
+    if (Msg == WM_SETREDRAW)
+        return 0;
+    errno = ENOSYS;
+    return 0;
 }
